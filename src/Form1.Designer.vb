@@ -1,0 +1,56 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents mnuAirfoilSaveMixed As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuSeperatorFile4 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnuAirfoilSaveDXF As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuAirfoilSave As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuFileSaveCoefficients As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuFileSaveSurface As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuResultsSave As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuSaveImage As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuSaveMidLevel As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuSeperatorFile5 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnuPrint As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuSeperatorFile6 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnuFileEnd As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuTopLevelFIle As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuFlap As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuMeanLineModify As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuSeperatorEdit2 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnuCoordinateSpacing As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuSmooth As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuTopLevelEdit As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuDisplayHelp As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuSeperatorView1 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnuGraphVelocity As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuGraphPressure As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuGraphPressure2 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuPressureDisplays As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuGraphBoundary As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuGraphGamma As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuSeperatorView2 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnuGraphVsAlpha As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuLiftVsDrag As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuGraphVelocityVsAirfoil As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuSeperatorView3 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnuViewResults As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuViewvsChord As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuViewStuff As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuTopLevelView As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuAirfoil_1 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuAirfoil_2 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuAirfoil_3 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuSeperatorTools1 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnuDeleteAirfoil As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuMultiple As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuShowAirfoilPoints As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuGraphicOptions As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuRename As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuSeperatorTools2 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnuAlpha As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuTopLevelTools As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuInviscid As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuViscous As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuSeperatorOptions1 As System.Windows.Forms.ToolStripSeparator
+End Class
