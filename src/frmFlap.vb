@@ -1,0 +1,7 @@
+Option Strict Off
+Option Explicit On
+
+' Placeholder until its own issue writes this dialog: it has no behaviour yet.
+Friend Class frmFlap
+	Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,115 @@
+Option Strict Off
+Option Explicit On
+
+Imports System.Threading
+
+''' <summary>
+''' Runs the program in this process on one UI thread, as its own start does: Form1 is shown and
+''' its Shown handler runs the splash, the licence check and the reset. Message boxes are answered
+''' and their texts kept; steps queued for a dialog run when that dialog is open.
+''' </summary>
+Friend Module Driver
+	Public ReadOnly Messages As New List(Of String)
+	Public Answer As DialogResult = DialogResult.Yes
+	Private ReadOnly Steps As New List(Of KeyValuePair(Of String, Action(Of Form)))
+	Private UiThread As Thread
+	Private Ui As Control
+	Private Pump As System.Windows.Forms.Timer
+	Public Folder As String
+
+	''' <summary>Starts the program (again) in a data folder of its own.</summary>
+	Public Sub Start(Optional ByVal NewFolder As Boolean = True)
+		If UiThread Is Nothing Then
+			Dim Ready As New ManualResetEvent(False)
+			UiThread = New Thread(Sub()
+				Ui = New Control
+				Ui.CreateControl()
+				Dim H = Ui.Handle
+				Pump = New System.Windows.Forms.Timer With {.Interval = 50}
+				AddHandler Pump.Tick, AddressOf Tick
+				Pump.Start()
+				Ready.Set()
+				Application.Run()
+			End Sub)
+			UiThread.SetApartmentState(ApartmentState.STA)
+			UiThread.IsBackground = True
+			UiThread.Start()
+			Ready.WaitOne()
+		End If
+		If NewFolder Or Folder Is Nothing Then
+			Folder = Path.Combine(Path.GetTempPath(), "AeroFoilTest" & Guid.NewGuid().ToString("N"))
+			Directory.CreateDirectory(Folder)
+		End If
+		Directory.SetCurrentDirectory(Folder)
+		Run(Sub()
+			Global.Project1.My.MyProject.Forms.Form1 = Nothing
+			Pi = 0
+			Messages.Clear()
+			MainForm = Global.Project1.My.MyProject.Forms.Form1
+			MainForm.Show()
+		End Sub)
+		WaitFor(Function() Pi <> 0)
+	End Sub
+
+	' The running main window: the UI thread's default instance of Form1.
+	Public MainForm As Form1
+
+	' Reads a value on the UI thread, where the forms' default instances live.
+	Public Function Read(Of T)(ByVal Value As Func(Of T)) As T
+		Dim Result As T
+		Run(Sub() Result = Value())
+		Return Result
+	End Function
+
+	''' <summary>Runs a step on the UI thread and waits for it, modal dialogs included.</summary>
+	Public Sub Run(ByVal Work As Action)
+		Dim Failure As Exception = Nothing
+		Ui.Invoke(Sub()
+			Try
+				Work()
+			Catch ex As Exception
+				Failure = ex
+			End Try
+		End Sub)
+		If Failure IsNot Nothing Then Throw New Exception("UI step failed", Failure)
+	End Sub
+
+	''' <summary>Queues a step for the next open form of that name.</summary>
+	Public Sub OnForm(ByVal FormName As String, ByVal Work As Action(Of Form))
+		SyncLock Steps
+			Steps.Add(New KeyValuePair(Of String, Action(Of Form))(FormName, Work))
+		End SyncLock
+	End Sub
+
+	Public Sub WaitFor(ByVal Condition As Func(Of Boolean), Optional ByVal Seconds As Integer = 60)
+		Dim Until As Date = Now.AddSeconds(Seconds)
+		Do Until Condition()
+			If Now > Until Then Throw New TimeoutException("The program did not get there in time")
+			Thread.Sleep(50)
+		Loop
+	End Sub
+
+	Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs)
+		For Each Open As Form In Application.OpenForms.Cast(Of Form)().ToList()
+			If Not Open.Visible Then Continue For
+			If Open.GetType().Name = "MessageBoxForm" Then
+				Dim Field = Open.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+				Messages.Add(If(Field Is Nothing, Open.Text, CStr(Field.GetValue(Open))))
+				Open.DialogResult = Answer
+				Open.Close()
+			ElseIf TypeOf Open Is frmSplashScreen Then
+				Open.Close()
+			Else
+				Dim Found As Action(Of Form) = Nothing
+				SyncLock Steps
+					Dim Index = Steps.FindIndex(Function(S) S.Key = Open.Name Or S.Key = Open.GetType().Name)
+					If Index >= 0 Then
+						Found = Steps(Index).Value
+						Steps.RemoveAt(Index)
+					End If
+				End SyncLock
+				If Found IsNot Nothing Then Found(Open)
+			End If
+		Next
+	End Sub
+End Module
