@@ -64,13 +64,16 @@ Friend Module Driver
 	''' <summary>Runs a step on the UI thread and waits for it, modal dialogs included.</summary>
 	Public Sub Run(ByVal Work As Action)
 		Dim Failure As Exception = Nothing
-		Ui.Invoke(Sub()
+		Dim Done As New ManualResetEvent(False)
+		Ui.BeginInvoke(New Action(Sub()
 			Try
 				Work()
 			Catch ex As Exception
 				Failure = ex
 			End Try
-		End Sub)
+			Done.Set()
+		End Sub))
+		If Not Done.WaitOne(TimeSpan.FromSeconds(180)) Then Throw New TimeoutException("A UI step did not finish; messages: " & String.Join(" | ", Messages))
 		If Failure IsNot Nothing Then Throw New Exception("UI step failed", Failure)
 	End Sub
 
@@ -79,6 +82,12 @@ Friend Module Driver
 		SyncLock Steps
 			Steps.Add(New KeyValuePair(Of String, Action(Of Form))(FormName, Work))
 		End SyncLock
+	End Sub
+
+	' Moves a scroll bar as the user does: the Value changes and its Scroll handlers run.
+	Public Sub Scroll(ByVal Bar As ScrollBar, ByVal Value As Integer)
+		Bar.Value = Value
+		Bar.GetType().GetMethod("OnScroll", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Bar, New Object() {New ScrollEventArgs(ScrollEventType.ThumbPosition, Value)})
 	End Sub
 
 	Public Sub WaitFor(ByVal Condition As Func(Of Boolean), Optional ByVal Seconds As Integer = 60)
@@ -108,7 +117,8 @@ Friend Module Driver
 						Steps.RemoveAt(Index)
 					End If
 				End SyncLock
-				If Found IsNot Nothing Then Found(Open)
+				' Run after this tick returns, so that the timer goes on ticking in any modal loop the step opens.
+				If Found IsNot Nothing Then Ui.BeginInvoke(New Action(Sub() Found(Open)))
 			End If
 		Next
 	End Sub
