@@ -77,6 +77,8 @@ Module Module1
 	Public Flap_Creation_Flag(2) As Boolean
 	Public Hinge_X(2), Hinge_Y(2), BreakPoint_X(2), Flap_Angle(2) As Double
 	Public Flap_Type(2) As Integer
+	' The un-flapped section a flapped one is rebuilt from (x/c, y/c; Original_Foil_Data_Count points)
+	Public Original_Air_Foil_Data_X(251, 2), Original_Air_Foil_Data_Y(251, 2) As Double
 	Public Mod_Creation_Flag(2), Six_Digit_Mod(2) As Boolean
 	Public Original_Name_Mod(2) As String
 	Public Design_Cl_Mod(3, 2), MeanLine_Mod(3, 2), MaxMean_Mod(3, 2), MaxMeanPosition_Mod(3, 2) As Double
