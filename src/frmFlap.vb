@@ -157,27 +157,28 @@ ErrorHandler:
 	''' closed by an arc about the hinge, one point per 2 degrees or less.
 	''' </summary>
 	Private Sub Build_Surface(ByRef Px() As Double, ByRef Py() As Double, ByVal m As Integer, ByRef Sx(,) As Double, ByRef Sy(,) As Double, ByVal Side As Integer, ByRef n As Integer)
-		Dim Fx(251), Fy(251), Rx(251), Ry(251) As Double
+		Dim Rx(251), Ry(251) As Double
 		Dim i, j, k, nf, nm, Steps As Integer
 		Dim t, c, s, Den, u, v, a0, r, dx, dy As Double
 
 		c = System.Math.Cos(Flap_Angle(Airfoil) * Degree)
 		s = System.Math.Sin(Flap_Angle(Airfoil) * Degree)
 
-		' Fixed points ahead of the break, the cut itself (interpolated), then the moving points.
+		' Fixed points ahead of the break and the cut itself (interpolated), then the turned points
+		' from the cut on.
 		k = 2
 		Do While Px(k) < BreakPoint_X(Airfoil) And k < m
 			k = k + 1
 		Loop
 		For i = 1 To k - 1
-			Fx(i) = Px(i) : Fy(i) = Py(i)
+			Sx(i, Side) = Px(i) : Sy(i, Side) = Py(i)
 		Next i
 		nf = k
 		t = (BreakPoint_X(Airfoil) - Px(k - 1)) / (Px(k) - Px(k - 1))
-		Fx(nf) = BreakPoint_X(Airfoil)
-		Fy(nf) = Py(k - 1) + t * (Py(k) - Py(k - 1))
-		Cut_Y(Side) = Fy(nf)
-		Rx(1) = Fx(nf) : Ry(1) = Fy(nf)
+		Sx(nf, Side) = BreakPoint_X(Airfoil)
+		Sy(nf, Side) = Py(k - 1) + t * (Py(k) - Py(k - 1))
+		Cut_Y(Side) = Sy(nf, Side)
+		Rx(1) = Sx(nf, Side) : Ry(1) = Sy(nf, Side)
 		nm = 1
 		For i = k To m
 			If Px(i) > BreakPoint_X(Airfoil) Then
@@ -193,56 +194,45 @@ ErrorHandler:
 			Ry(i) = Hinge_Y(Airfoil) - dx * s + dy * c
 		Next i
 
-		' The first moving segment (nearest the cut) that crosses a fixed segment ends the fixed part.
-		n = 0
+		' The first turned segment (nearest the cut) that crosses a fixed segment ends the fixed
+		' part at the crossing; the turned points go on from that segment's far end.
 		For j = 1 To nm - 1
 			For i = nf - 1 To 1 Step -1
-				Den = (Fx(i + 1) - Fx(i)) * (Ry(j + 1) - Ry(j)) - (Fy(i + 1) - Fy(i)) * (Rx(j + 1) - Rx(j))
+				Den = (Sx(i + 1, Side) - Sx(i, Side)) * (Ry(j + 1) - Ry(j)) - (Sy(i + 1, Side) - Sy(i, Side)) * (Rx(j + 1) - Rx(j))
 				If Den <> 0 Then
-					u = ((Rx(j) - Fx(i)) * (Ry(j + 1) - Ry(j)) - (Ry(j) - Fy(i)) * (Rx(j + 1) - Rx(j))) / Den
-					v = ((Rx(j) - Fx(i)) * (Fy(i + 1) - Fy(i)) - (Ry(j) - Fy(i)) * (Fx(i + 1) - Fx(i))) / Den
+					u = ((Rx(j) - Sx(i, Side)) * (Ry(j + 1) - Ry(j)) - (Ry(j) - Sy(i, Side)) * (Rx(j + 1) - Rx(j))) / Den
+					v = ((Rx(j) - Sx(i, Side)) * (Sy(i + 1, Side) - Sy(i, Side)) - (Ry(j) - Sy(i, Side)) * (Sx(i + 1, Side) - Sx(i, Side))) / Den
 					If u > 0 And u <= 1 And v >= 0 And v < 1 Then
-						For k = 1 To i
-							Sx(k, Side) = Fx(k) : Sy(k, Side) = Fy(k)
-						Next k
-						Sx(i + 1, Side) = Fx(i) + u * (Fx(i + 1) - Fx(i))
-						Sy(i + 1, Side) = Fy(i) + u * (Fy(i + 1) - Fy(i))
 						n = i + 1
-						For k = j + 1 To nm
-							n = n + 1
-							Sx(n, Side) = Rx(k) : Sy(n, Side) = Ry(k)
-						Next k
-						Exit Sub
+						Sx(n, Side) = Sx(i, Side) + u * (Sx(n, Side) - Sx(i, Side))
+						Sy(n, Side) = Sy(i, Side) + u * (Sy(n, Side) - Sy(i, Side))
+						GoTo Turned_Part
 					End If
 				End If
 			Next i
 		Next j
 
-		For k = 1 To nf
-			Sx(k, Side) = Fx(k) : Sy(k, Side) = Fy(k)
-		Next k
+		' No crossing: the opening side gets the arc; on a closing side the turned points ahead of
+		' the cut face are dropped below.
+		j = 0
 		n = nf
-		' A closing side whose turned part leaves through the cut face keeps only what lies aft of it.
-		If Rx(1) < Fx(nf) Then
-			For k = 2 To nm
-				If Rx(k) > Fx(nf) Then
-					n = n + 1
-					Sx(n, Side) = Rx(k) : Sy(n, Side) = Ry(k)
-				End If
+		If Rx(1) > Sx(nf, Side) Then
+			a0 = System.Math.Atan2(Sy(nf, Side) - Hinge_Y(Airfoil), Sx(nf, Side) - Hinge_X(Airfoil))
+			r = System.Math.Sqrt((Sx(nf, Side) - Hinge_X(Airfoil)) ^ 2 + (Sy(nf, Side) - Hinge_Y(Airfoil)) ^ 2)
+			Steps = Int(System.Math.Abs(Flap_Angle(Airfoil)) / 2) + 1
+			For k = 1 To Steps - 1
+				n = n + 1
+				Sx(n, Side) = Hinge_X(Airfoil) + r * System.Math.Cos(a0 - Flap_Angle(Airfoil) * Degree * k / Steps)
+				Sy(n, Side) = Hinge_Y(Airfoil) + r * System.Math.Sin(a0 - Flap_Angle(Airfoil) * Degree * k / Steps)
 			Next k
-			Exit Sub
 		End If
-		a0 = System.Math.Atan2(Fy(nf) - Hinge_Y(Airfoil), Fx(nf) - Hinge_X(Airfoil))
-		r = System.Math.Sqrt((Fx(nf) - Hinge_X(Airfoil)) ^ 2 + (Fy(nf) - Hinge_Y(Airfoil)) ^ 2)
-		Steps = Int(System.Math.Abs(Flap_Angle(Airfoil)) / 2) + 1
-		For k = 1 To Steps - 1
-			n = n + 1
-			Sx(n, Side) = Hinge_X(Airfoil) + r * System.Math.Cos(a0 - Flap_Angle(Airfoil) * Degree * k / Steps)
-			Sy(n, Side) = Hinge_Y(Airfoil) + r * System.Math.Sin(a0 - Flap_Angle(Airfoil) * Degree * k / Steps)
-		Next k
-		For k = 1 To nm
-			n = n + 1
-			Sx(n, Side) = Rx(k) : Sy(n, Side) = Ry(k)
+
+Turned_Part:
+		For k = j + 1 To nm
+			If Rx(k) > Sx(n, Side) Then
+				n = n + 1
+				Sx(n, Side) = Rx(k) : Sy(n, Side) = Ry(k)
+			End If
 		Next k
 	End Sub
 
