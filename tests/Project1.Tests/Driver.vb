@@ -98,12 +98,6 @@ Friend Module Driver
 		Loop
 	End Sub
 
-	''' <summary>Moves a scroll bar as the user does: its Scroll handlers run, then it takes the value.</summary>
-	Public Sub Scroll(ByVal Bar As ScrollBar, ByVal Value As Integer)
-		GetType(ScrollBar).GetMethod("OnScroll", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Bar, New Object() {New ScrollEventArgs(ScrollEventType.ThumbPosition, Value)})
-		Bar.Value = Value
-	End Sub
-
 	Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs)
 		For Each Open As Form In Application.OpenForms.Cast(Of Form)().ToList()
 			If Not Open.Visible Then Continue For
