@@ -112,4 +112,10 @@ Friend Module Driver
 			End If
 		Next
 	End Sub
+
+	''' <summary>Moves a scroll bar as a user does: its Value, then its Scroll event.</summary>
+	Public Sub Scroll(ByVal Bar As ScrollBar, ByVal Value As Integer)
+		Bar.Value = Value
+		GetType(ScrollBar).GetMethod("OnScroll", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Bar, New Object() {New ScrollEventArgs(ScrollEventType.ThumbPosition, Value)})
+	End Sub
 End Module
