@@ -203,6 +203,7 @@ ErrorHandler:
             Me.Refresh()
             frmRename.ShowDialog()
             Me.Refresh()
+            Application.DoEvents() ' Under Mono the old picture is repainted later; let that happen before drawing.
 
             ' Renaming needs only a redraw, never a recalculation.
             If Recalculation_Flag Then
@@ -222,6 +223,7 @@ ErrorHandler:
         Me.Refresh()
         frmDisplayOptions.ShowDialog()
         Me.Refresh()
+        Application.DoEvents() ' Under Mono the blank picture set by OK is painted later; let that happen before drawing.
 
         Display()
     End Sub
@@ -453,6 +455,7 @@ Sub mnuCoordinateSpacing_Click(ByVal eventSender As System.Object, ByVal eventAr
         Me.Refresh()
         frmCoordinateSpacing.ShowDialog()
         Me.Refresh()
+        Application.DoEvents() ' Under Mono the cleared picture is repainted later; let that happen before drawing.
 
         ' A spacing error discards the airfoil rather than keeping partial data.
         If ErrorFlag Then
@@ -523,6 +526,7 @@ ErrorHandler:
         OptionButton3.Enabled = False
         OptionButton4.Enabled = True
         OptionButton5.Enabled = False
+        Application.DoEvents() ' Under Mono the newly shown buttons repaint the picture later; let that happen before drawing.
 
         ' This copy of the count and coordinates is what Cancel restores, whatever Smooth and
         ' Accept did in between.
