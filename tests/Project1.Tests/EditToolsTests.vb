@@ -10,6 +10,16 @@ Public Class EditToolsTests
 		Driver.Run(Sub() Driver.MainForm.mnuNACAGenerate4.PerformClick())
 	End Sub
 
+	' Edit > Coordinate Spacing: the given choice, then OK.
+	Private Shared Sub Respace(ByVal Choice As String)
+		Driver.OnForm("frmCoordinateSpacing", Sub(f)
+			Dim Control As Object = f.Controls.Find(Choice, True)(0)
+			Control.PerformClick()
+			CType(f, frmCoordinateSpacing).UpdateCalcs.PerformClick()
+		End Sub)
+		Driver.Run(Sub() Driver.MainForm.mnuCoordinateSpacing.PerformClick())
+	End Sub
+
 	' Half thickness of a NACA 00xx section (closed trailing edge) at x/c.
 	Private Shared Function Thickness(ByVal X As Double, ByVal T As Double) As Double
 		Return 5 * T * (0.2969 * Math.Sqrt(X) - 0.126 * X - 0.3516 * X ^ 2 + 0.2843 * X ^ 3 - 0.1036 * X ^ 4)
@@ -47,11 +57,7 @@ Public Class EditToolsTests
 			Next
 			Foil_Data_Count(0) = 61
 		End Sub)
-		Driver.OnForm("frmCoordinateSpacing", Sub(f)
-			CType(f, frmCoordinateSpacing).OneTwentyOne.PerformClick()
-			CType(f, frmCoordinateSpacing).UpdateCalcs.PerformClick()
-		End Sub)
-		Driver.Run(Sub() Driver.MainForm.mnuCoordinateSpacing.PerformClick())
+		Respace("OneTwentyOne")
 		Assert.Equal(121, Driver.Read(Function() Foil_Data_Count(0)))
 		For I = 1 To 121
 			Dim X = Driver.Read(Function() Air_Foil_Data_X(I, 0) / Chord(0) + 0.5)
@@ -62,16 +68,8 @@ Public Class EditToolsTests
 		Assert.True(Driver.Read(Function() Lift_Coef(Num_Alpha, 0)) > 1)
 
 		' 181 points doubled would be 361: Double is refused and the 241 preselected stays.
-		Driver.OnForm("frmCoordinateSpacing", Sub(f)
-			CType(f, frmCoordinateSpacing).OneEightOne.PerformClick()
-			CType(f, frmCoordinateSpacing).UpdateCalcs.PerformClick()
-		End Sub)
-		Driver.Run(Sub() Driver.MainForm.mnuCoordinateSpacing.PerformClick())
-		Driver.OnForm("frmCoordinateSpacing", Sub(f)
-			CType(f, frmCoordinateSpacing).DoubleSurface.PerformClick()
-			CType(f, frmCoordinateSpacing).UpdateCalcs.PerformClick()
-		End Sub)
-		Driver.Run(Sub() Driver.MainForm.mnuCoordinateSpacing.PerformClick())
+		Respace("OneEightOne")
+		Respace("DoubleSurface")
 		Assert.Equal(241, Driver.Read(Function() Foil_Data_Count(0)))
 	End Sub
 
