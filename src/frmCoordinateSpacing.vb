@@ -411,8 +411,8 @@ ErrorHandler:
 
         On Error GoTo Error_Handler
 
-        ' Any Airfoil index above 1 skips drawing; the label below still disposes the brush.
-        If Airfoil > 1 Then GoTo Error_Handler
+        ' An Airfoil index past the third slot skips drawing; the label below still disposes the brush.
+        If Airfoil > 2 Then GoTo Error_Handler
 
         Dim sx As Integer
         Dim sy As Integer
