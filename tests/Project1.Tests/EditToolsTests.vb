@@ -34,14 +34,19 @@ Public Class EditToolsTests
 		End Sub)
 	End Sub
 
-	' Non-white pixels of the picture the program drew last (Display keeps a copy on the clipboard).
-	Private Shared Function Ink() As Integer
-		Dim Bmp As New Bitmap(Driver.Read(Function() Global.Project1.My.MyProject.Computer.Clipboard.GetImage()))
+	' The picture the program drew last (Display and the previews keep a copy on the clipboard).
+	Private Shared Function Picture() As Image
+		Return Global.Project1.My.MyProject.Computer.Clipboard.GetImage()
+	End Function
+
+	' Pixels of the last picture that are not white, or of the given colour.
+	Private Shared Function Ink(Optional ByVal Drawn As Image = Nothing, Optional ByVal Argb As Integer = 0) As Integer
+		Dim Bmp As New Bitmap(If(Drawn, Driver.Read(Function() Picture())))
 		Dim Data = Bmp.LockBits(New Rectangle(0, 0, Bmp.Width, Bmp.Height), Imaging.ImageLockMode.ReadOnly, Imaging.PixelFormat.Format32bppArgb)
 		Dim Pixels(Bmp.Width * Bmp.Height - 1) As Integer
 		Runtime.InteropServices.Marshal.Copy(Data.Scan0, Pixels, 0, Pixels.Length)
 		Bmp.UnlockBits(Data)
-		Return Pixels.Count(Function(P) P <> -1)
+		Return Pixels.Count(Function(P) If(Argb = 0, P <> -1, P = Argb))
 	End Function
 
 	<Fact>
@@ -71,6 +76,24 @@ Public Class EditToolsTests
 		Respace("OneEightOne")
 		Respace("DoubleSurface")
 		Assert.Equal(241, Driver.Read(Function() Foil_Data_Count(0)))
+	End Sub
+
+	<Fact>
+	Public Sub SpacingPreviewMarksThePointsOfTheThirdSection()
+		Driver.Start()
+		LoadNaca()
+		Driver.Run(Sub() Driver.MainForm.mnuAirfoil_2.PerformClick())
+		LoadNaca(15)
+		Driver.Run(Sub() Driver.MainForm.mnuAirfoil_3.PerformClick())
+		LoadNaca(18)
+		Dim Preview As Image = Nothing
+		Driver.OnForm("frmCoordinateSpacing", Sub(f)
+			Preview = Picture()
+			CType(f, frmCoordinateSpacing).Cancel.PerformClick()
+		End Sub)
+		Driver.Run(Sub() Driver.MainForm.mnuCoordinateSpacing.PerformClick())
+		Assert.Equal(2, Driver.Read(Function() Airfoil))
+		Assert.True(Ink(Preview, Color.Red.ToArgb()) > 300)
 	End Sub
 
 	<Fact>
