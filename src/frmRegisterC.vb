@@ -99,7 +99,7 @@ ErrH:
         End If
         Registration = "License Name: " & PendingLicensedUser & "  " & PendingLicenseType & "    Serial Number: " & PendingLicenseNumber
         Registration = "Address=" & UpgradeType & "&EMail=" & EMail & "&License=" & Registration
-        Process.Start("http://registration.example/RegisterEmail.php?" & Registration)
+        Routines.ShellExecute(0, vbNullString, "http://registration.example/RegisterEmail.php?" & Registration, vbNullString, vbNullString, SW_SHOW)
         Me.Close()
         Exit Sub
 ErrH:
