@@ -43,16 +43,16 @@ Friend Class frmAbout
 		AddField("Serial Number:", lblLicenseNumber, 98)
 		AddField("Registration:", lblRegistrationNumber, 116)
 		AddField("Expires:", lblExpiration, 134)
-		TechSupportEMail.Text = "Technical support: " & SupportAddress
-		TechSupportEMail.TextAlign = System.Drawing.ContentAlignment.TopCenter
-		TechSupportEMail.SetBounds(8, 162, 346, 17)
+		AddField("Support:", TechSupportEMail, 156)
+		TechSupportEMail.Text = SupportAddress
 		cmdOK.Text = "OK"
 		cmdOK.SetBounds(132, 188, 97, 25)
-		Controls.AddRange(New System.Windows.Forms.Control() {lblTitle, lblVersion, TechSupportEMail, cmdOK})
+		Controls.AddRange(New System.Windows.Forms.Control() {lblTitle, lblVersion, cmdOK})
 		AcceptButton = cmdOK
-		ClientSize = New System.Drawing.Size(362, 222)
+		ClientSize = New System.Drawing.Size(362, 250)
+		AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+		AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
 		ControlBox = False
-		Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!)
 		FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
 		MaximizeBox = False
 		MinimizeBox = False
@@ -101,7 +101,7 @@ Friend Class frmAbout
 		Dim Body As String
 		On Error GoTo ErrHandler
 		Body = "License Name: " & LicensedUser & vbCrLf & "License Type: " & LicenseType & vbCrLf & "Serial Number: " & LicenseNumber & vbCrLf & "Registration: " & RegistrationNumber & vbCrLf & "Version: " & AeroFoilVersion & vbCrLf
-		ShellExecute(0, vbNullString, "mailto:" & SupportAddress & "?subject=" & Uri.EscapeDataString("AeroFoil " & AeroFoilVersion & " support") & "&body=" & Uri.EscapeDataString(Body), vbNullString, vbNullString, 1)
+		ShellExecute(0, vbNullString, "mailto:" & SupportAddress & "?subject=" & Uri.EscapeDataString("AeroFoil technical support") & "&body=" & Uri.EscapeDataString(Body), vbNullString, vbNullString, 1)
 ErrHandler:
 	End Sub
 End Class

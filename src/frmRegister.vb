@@ -46,9 +46,10 @@ Friend Class frmRegister
 		ContinueRegistration.Text = "Continue"
 		ContinueRegistration.SetBounds(184, 184, 97, 25)
 		Controls.AddRange(New System.Windows.Forms.Control() {Label1, Label2, lblLicensedUser, Label5, lblLicenseType, lblLicenseMessage, CancelRegistration, ContinueRegistration})
-		ClientSize = New System.Drawing.Size(362, 218)
+		ClientSize = New System.Drawing.Size(362, 246)
+		AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+		AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
 		ControlBox = False
-		Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!)
 		FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
 		MaximizeBox = False
 		MinimizeBox = False
