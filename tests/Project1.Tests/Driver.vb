@@ -123,3 +123,24 @@ Friend Module Driver
 		Next
 	End Sub
 End Module
+
+' Closes the program's windows after the last test on the UI thread: under Mono a form left to the
+' finalizer can throw while the test process exits.
+<CollectionDefinition("Program")>
+Public Class ProgramCollection
+	Implements ICollectionFixture(Of ProgramShutdown)
+End Class
+
+Public Class ProgramShutdown
+	Implements IDisposable
+
+	Public Sub Dispose() Implements IDisposable.Dispose
+		If Driver.MainForm Is Nothing Then Return
+		Driver.Run(Sub()
+			For Each Open As Form In Application.OpenForms.Cast(Of Form)().Reverse().ToList()
+				Open.Dispose()
+			Next
+		End Sub)
+	End Sub
+End Class
+
