@@ -121,7 +121,7 @@ Friend Class frmReynoldsNumberCalculator
 			' value outside 1 to 10049 raises an error that goes to the handler.
 			Number_Bar.Value = Int(Reynolds(0, 0) / 2000.0#)
 		Else
-			Number_Bar.Value = Int(Free_Stream(0, 0) / 20)
+			Number_Bar.Value = Int(Free_Stream(0, 0) * 20)
 		End If
 		' Altitude_Bar is in whole feet. Chord_Length_Bar is in hundredths of an inch, so a 4 ft
 		' chord is 4 * 1200 = 4800.
