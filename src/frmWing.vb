@@ -705,7 +705,7 @@ Error_Handler:
     End Sub
     Private Sub Gross_Weight_Bar_Change(ByVal EventSender As System.Object, ByVal EventArgs As System.Windows.Forms.ScrollEventArgs) Handles Gross_Weight_Bar.Scroll
         On Error GoTo Error_Handler
-        Gross_Weight.Text = FormatNumber(10001 - EventArgs.NewValue, 0) & " lb"
+        Gross_Weight.Text = FormatNumber(10000 - EventArgs.NewValue, 0) & " lb"
         Gross_WeightKG.Text = FormatNumber(0.45359237 * (10000 - EventArgs.NewValue), 0) & " kg"
         GrossWeight = 10000 - EventArgs.NewValue
 Error_Handler:
