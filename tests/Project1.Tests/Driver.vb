@@ -90,6 +90,39 @@ Friend Module Driver
 		Bar.GetType().GetMethod("OnScroll", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Bar, New Object() {New ScrollEventArgs(ScrollEventType.ThumbPosition, Value)})
 	End Sub
 
+	''' <summary>
+	''' Like OnForm, but the step waits until no message box is open (the dialog's Load, which may
+	''' show one, has ended), so it never runs in the middle of Load. A failure is kept in Messages.
+	''' </summary>
+	Public Sub OnFormLater(ByVal FormName As String, ByVal Work As Action(Of Form))
+		OnForm(FormName, Sub(F)
+			Dim Wait As New System.Windows.Forms.Timer With {.Interval = 50}
+			AddHandler Wait.Tick, Sub()
+				If Application.OpenForms.Cast(Of Form)().Any(Function(O) O.Visible AndAlso O.GetType().Name = "MessageBoxForm") Then Return
+				Wait.Dispose()
+				Try
+					Work(F)
+				Catch ex As Exception
+					Messages.Add("Step failed: " & ex.ToString())
+				End Try
+			End Sub
+			Wait.Start()
+		End Sub)
+	End Sub
+
+	''' <summary>Answers the next InputBox (under Mono a plain Form with one TextBox) with Text.</summary>
+	Public Sub Type(ByVal Text As String)
+		OnForm("Form", Sub(F)
+			F.Controls.OfType(Of TextBox)().First().Text = Text
+			F.DialogResult = DialogResult.OK
+		End Sub)
+	End Sub
+
+	''' <summary>Clicks a control (a label, a button) as the user would, raising its Click event.</summary>
+	Public Sub Click(ByVal Target As Control)
+		GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Target, {EventArgs.Empty})
+	End Sub
+
 	Public Sub WaitFor(ByVal Condition As Func(Of Boolean), Optional ByVal Seconds As Integer = 60)
 		Dim Until As Date = Now.AddSeconds(Seconds)
 		Do Until Condition()
