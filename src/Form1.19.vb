@@ -613,10 +613,10 @@ ErrorHandler:
         Call Max_Display()
         Display()
         Recalculation_Flag = False
-        If Airfoil = 1 Then
+        If Airfoil = 0 Then
             btnAirfoil1.PerformClick()
         Else
-            If Airfoil = 2 Then
+            If Airfoil = 1 Then
                 btnAirfoil2.PerformClick()
             Else
                 btnAirfoil3.PerformClick()

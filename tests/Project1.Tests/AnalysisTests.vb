@@ -153,6 +153,8 @@ Public Class AnalysisTests
 		Assert.Equal(Result(5), Result(0))
 		Assert.Equal(Math.Sqrt(1200 / (0.5 * Result(3) * Result(4) * Result(2))), Result(1), 6)
 		Assert.InRange(Result(1), 50, Result(0) - 1)
+		' The section shown before (the root) is shown again.
+		Assert.Equal(0, Driver.Read(Function() Airfoil))
 	End Sub
 
 	<Fact>
