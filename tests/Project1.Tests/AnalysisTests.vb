@@ -14,15 +14,19 @@ Public Class AnalysisTests
 		Assert.Equal("NACA 0012", Driver.Read(Function() Header(0)))
 	End Sub
 
-	' Opens Options > Reynolds Number, types the Reynolds number and presses OK.
+	' Opens Options > Reynolds Number and runs Steps in the dialog once its Load has ended.
+	Private Shared Sub InReynoldsDialog(ByVal Steps As Action(Of frmReynoldsNumberCalculator))
+		Driver.OnFormLater("frmReynoldsNumberCalculator", Sub(F) Steps(CType(F, frmReynoldsNumberCalculator)))
+		Driver.Run(Sub() Driver.MainForm.mnuReynoldsNumber.PerformClick())
+	End Sub
+
+	' Types the Reynolds number into the dialog and presses OK.
 	Private Shared Sub SetReynolds(ByVal Value As String)
-		Driver.OnFormLater("frmReynoldsNumberCalculator", Sub(F)
-			Dim R = CType(F, frmReynoldsNumberCalculator)
+		InReynoldsDialog(Sub(R)
 			Driver.Type(Value)
 			Driver.Click(R.Reynold)
 			R.UpdateCalcs.PerformClick()
 		End Sub)
-		Driver.Run(Sub() Driver.MainForm.mnuReynoldsNumber.PerformClick())
 	End Sub
 
 	Private Shared Function Column(ByVal Values As Double(,)) As Double()
@@ -59,8 +63,7 @@ Public Class AnalysisTests
 	Public Sub ReynoldsMillionAtOneFootGivesTheSeaLevelVelocity()
 		StartWithNaca0012()
 		Dim Shown As String = ""
-		Driver.OnFormLater("frmReynoldsNumberCalculator", Sub(F)
-			Dim R = CType(F, frmReynoldsNumberCalculator)
+		InReynoldsDialog(Sub(R)
 			Driver.Type("1")
 			Driver.Click(R.Airfoil_Chord)
 			Driver.Type("1000000")
@@ -68,7 +71,6 @@ Public Class AnalysisTests
 			Shown = R.Free_Stream_Velocity.Text
 			R.UpdateCalcs.PerformClick()
 		End Sub)
-		Driver.Run(Sub() Driver.MainForm.mnuReynoldsNumber.PerformClick())
 		' V = Re * mu / (rho * c) with the sea-level rho the dialog sets and the viscosity of the reset.
 		Dim V = 1000000.0 * 0.000000375 / (0.00237689 * 1.0)
 		Assert.Equal("157.8 ft/sec", Shown)
@@ -81,14 +83,12 @@ Public Class AnalysisTests
 	Public Sub TypedNonNumberReachesSelectErrorAndTheDialogGoesOn()
 		StartWithNaca0012()
 		Dim Text As String = ""
-		Driver.OnFormLater("frmReynoldsNumberCalculator", Sub(F)
-			Dim R = CType(F, frmReynoldsNumberCalculator)
+		InReynoldsDialog(Sub(R)
 			Driver.Type("abc")
 			Driver.Click(R.Reynold)
 			Text = R.Reynold.Text
 			R.Cancel.PerformClick()
 		End Sub)
-		Driver.Run(Sub() Driver.MainForm.mnuReynoldsNumber.PerformClick())
 		Assert.Contains("Please enter a number.", Driver.Messages)
 		Assert.Equal("3,000,000", Text)
 		Assert.Equal(3000000.0, Driver.Read(Function() Reynolds(0, 0)))
@@ -97,17 +97,15 @@ Public Class AnalysisTests
 	<Fact>
 	Public Sub ReopenedInVelocityModeTheBarHoldsTheVelocity()
 		StartWithNaca0012()
-		Driver.OnFormLater("frmReynoldsNumberCalculator", Sub(F)
-			CType(F, frmReynoldsNumberCalculator).Velocity_Calculation.Checked = True
-			CType(F, frmReynoldsNumberCalculator).Cancel.PerformClick()
+		InReynoldsDialog(Sub(R)
+			R.Velocity_Calculation.Checked = True
+			R.Cancel.PerformClick()
 		End Sub)
-		Driver.Run(Sub() Driver.MainForm.mnuReynoldsNumber.PerformClick())
 		Dim Bar As Integer
-		Driver.OnFormLater("frmReynoldsNumberCalculator", Sub(F)
-			Bar = CType(F, frmReynoldsNumberCalculator).Number_Bar.Value
-			CType(F, frmReynoldsNumberCalculator).Cancel.PerformClick()
+		InReynoldsDialog(Sub(R)
+			Bar = R.Number_Bar.Value
+			R.Cancel.PerformClick()
 		End Sub)
-		Driver.Run(Sub() Driver.MainForm.mnuReynoldsNumber.PerformClick())
 		Driver.Run(Sub() Global.Project1.My.MyProject.Forms.frmReynoldsNumberCalculator = Nothing)
 		Assert.Equal(Int(Driver.Read(Function() Free_Stream(0, 0)) * 20), Bar)
 	End Sub
@@ -161,12 +159,11 @@ Public Class AnalysisTests
 	Public Sub CompressibilityRaisesTheLiftSlopeAtHigherMach()
 		StartWithNaca0012()
 		Driver.Run(Sub() Driver.MainForm.mnuViscous.PerformClick())
-		Driver.OnFormLater("frmReynoldsNumberCalculator", Sub(F)
+		InReynoldsDialog(Sub(R)
 			Driver.Type("450")
-			Driver.Click(CType(F, frmReynoldsNumberCalculator).Free_Stream_Velocity)
-			CType(F, frmReynoldsNumberCalculator).UpdateCalcs.PerformClick()
+			Driver.Click(R.Free_Stream_Velocity)
+			R.UpdateCalcs.PerformClick()
 		End Sub)
-		Driver.Run(Sub() Driver.MainForm.mnuReynoldsNumber.PerformClick())
 		Dim Plain = Column(Lift_Coef)
 		Driver.Run(Sub() Driver.MainForm.mnuKarmanTsien.PerformClick())
 		Dim Corrected = Column(Lift_Coef)
