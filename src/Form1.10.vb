@@ -317,6 +317,10 @@ AllErrors:
             doubleBuffer.Render(GraphicsFromImage)
             My.Computer.Clipboard.SetImage(bmp)
         End Using
+        ' The picture box keeps the plot as its Image and paints it now, so a later repaint (this
+        ' host delivers them after the drawing above) shows this plot, not an older one.
+        Big_Picture.Image = bmp
+        Big_Picture.Update()
         ' free the BufferedGraphics, bufferedG1/2 and their related Graphics objs
         doubleBuffer.Dispose()
         MyBrush.Dispose()
