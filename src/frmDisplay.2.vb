@@ -298,7 +298,7 @@ L0:
 		
 		ChordPosition = ((C / 100) - 0.5) * Chord(Airfoil) 'From point one to point two
 		
-		Temp = Velocity(First, J, Airfoil) + (Velocity(First, J, Airfoil) - Velocity(Last, J, Airfoil)) * (ChordPosition - Air_Foil_Profile_X(First, Airfoil)) / (Air_Foil_Profile_X(Last, Airfoil) - Air_Foil_Profile_X(First, Airfoil))
+		Temp = Velocity(First, J, Airfoil) + (Velocity(Last, J, Airfoil) - Velocity(First, J, Airfoil)) * (ChordPosition - Air_Foil_Profile_X(First, Airfoil)) / (Air_Foil_Profile_X(Last, Airfoil) - Air_Foil_Profile_X(First, Airfoil))
 		' The result is the speed ratio to the free stream and is always non-negative.
 		VelocityVsAlpha = Math.Abs(Temp / Free_Stream(J, Airfoil))
 		
