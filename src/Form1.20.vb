@@ -153,11 +153,11 @@ ErrorHandler:
                 Data_File(Airfoil) = CommonDialog1Save.FileName
                 S = Data_File(Airfoil)
                 Chars = Len(S)
-                ' Walks back from the end of the chosen path to the last backslash (character code
-                ' 92), so Results_Directory keeps the trailing backslash. For example,
+                ' Walks back from the end of the chosen path to the last backslash or slash (character
+                ' code 92 or 47), so Results_Directory keeps the trailing separator. For example,
                 ' "C:\Results\foil.jpg" gives "C:\Results\".
                 Index = Asc(Mid(S, Chars, 1))
-                While Index <> 92
+                While Index <> 92 And Index <> 47
                     Chars = Chars - 1
                     Index = Asc(Mid(S, Chars, 1))
                 End While

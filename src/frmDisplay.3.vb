@@ -81,10 +81,10 @@ Partial Public Class frmDisplay
                 null_position = Len(dialog_string)
                 null_char = Asc(Mid(dialog_string, null_position, 1))
 
-                ' Scans back to the last backslash (code 92), so "C:\Res\a.jpg" leaves "C:\Res\"
-                ' with its trailing backslash as the next save folder. A name with no backslash
-                ' raises an error and nothing is saved.
-                Do Until null_char = 92
+                ' Scans back to the last backslash or slash (code 92 or 47), so "C:\Res\a.jpg" leaves
+                ' "C:\Res\" with its trailing separator as the next save folder. A name with no
+                ' separator raises an error and nothing is saved.
+                Do Until null_char = 92 Or null_char = 47
                     null_position = null_position - 1
                     null_char = Asc(Mid(dialog_string, null_position, 1))
                 Loop
