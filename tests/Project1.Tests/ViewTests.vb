@@ -157,15 +157,21 @@ Public Class ViewTests
 		Assert.False(Driver.Read(Function() Global.Project1.My.MyProject.Forms.frmResultsSpecific.Visible))
 	End Sub
 
-	<Fact>
-	Public Sub CoefficientsTableHasOneRowPerAngleWithTheComputedLift()
-		AnalyseNaca2412()
+	' Opens a View > Tabulated Results window and returns its text.
+	Private Shared Function OpenTable(ByVal Item As String) As String
 		Dim Text As String = Nothing
 		Driver.OnForm("frmResults", Sub(f)
 			Text = CType(f, frmResults).Text1.Text
 			f.Close()
 		End Sub)
-		Click("mnuViewResults")
+		Click(Item)
+		Return Text
+	End Function
+
+	<Fact>
+	Public Sub CoefficientsTableHasOneRowPerAngleWithTheComputedLift()
+		AnalyseNaca2412()
+		Dim Text As String = OpenTable("mnuViewResults")
 		Dim Rows = Regex.Matches(Text, "^ +(-?\d+\.\d\d) +(-?\d\.\d\d\d) ", RegexOptions.Multiline)
 		Assert.Equal(Num_Alpha + 1, Rows.Count)
 		For I = 0 To Num_Alpha
@@ -177,12 +183,7 @@ Public Class ViewTests
 	<Fact>
 	Public Sub SurfaceValuesTableHasOneRowPerChordStation()
 		AnalyseNaca2412()
-		Dim Text As String = Nothing
-		Driver.OnForm("frmResults", Sub(f)
-			Text = CType(f, frmResults).Text1.Text
-			f.Close()
-		End Sub)
-		Click("mnuViewvsChord")
+		Dim Text As String = OpenTable("mnuViewvsChord")
 		' 51 points: the leading edge is point 26, so each surface has 26 stations.
 		Dim Rows = Regex.Matches(Text, "^  ([01]\.\d{5}) ", RegexOptions.Multiline)
 		Assert.Equal(26, Rows.Count)
