@@ -90,9 +90,9 @@ Create_Airfoil_Error:
 
         T = CommonDialog1Open.FileName
 		
-		' Scans back to the last backslash. The stored directory keeps that trailing backslash.
+		' Scans back to the last backslash or slash. The stored directory keeps that trailing separator.
 		I = Len(T)
-		While Asc(Mid(T, I, 1)) <> Asc("\")
+		While Asc(Mid(T, I, 1)) <> Asc("\") And Asc(Mid(T, I, 1)) <> Asc("/")
 			I = I - 1
 		End While
 		Design_Directory = Mid(T, 1, I)
@@ -217,10 +217,10 @@ open_file_error:
 
         Dir = Data_File(Airfoil)
 		Pos = Len(Dir)
-		While Asc(Mid(Dir, Pos, 1)) <> Asc("\")
+		While Asc(Mid(Dir, Pos, 1)) <> Asc("\") And Asc(Mid(Dir, Pos, 1)) <> Asc("/")
 			Pos = Pos - 1
 		End While
-		Airfoil_Directory = Mid(Dir, 1, Pos)
+		Design_Directory = Mid(Dir, 1, Pos)
 		
 		
 		DA = CommonDialog1Save.FileName

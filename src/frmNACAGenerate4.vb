@@ -336,7 +336,7 @@ Calculate_Error:
     Private Function Thickness_Profile(ByRef X As Double, ByRef T As Double) As Double
         On Error GoTo Thickness_Profile_Error
 
-        Return (0.2969 * X ^ 0.5 - 0.126 * X - 0.3516 * X ^ 2 + 0.2843 * X ^ 3 - 0.1034 * X ^ 4) * T / 0.2
+        Return (0.2969 * X ^ 0.5 - 0.126 * X - 0.3516 * X ^ 2 + 0.2843 * X ^ 3 - 0.1015 * X ^ 4) * T / 0.2
 
 Thickness_Profile_Error:
 
@@ -552,7 +552,7 @@ Mean_Line_Max_Error:
                 NACA_MaxMeanPosition = 10
                 MaxMeanPos_Bar.Value = 100
             End If
-            If NACA_MaxMean < 1 And NACA_MaxMeanPosition > 0 Then
+            If NACA_MaxMean < 0.01 And NACA_MaxMeanPosition > 0 Then
                 NACA_MaxMeanPosition = 0
                 MaxMeanPos_Bar.Value = 0
             End If
