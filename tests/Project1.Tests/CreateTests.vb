@@ -8,18 +8,6 @@ Option Explicit On
 <Collection("Program")>
 Public Class CreateTests
 
-	' The dialog's steps run from its own message loop, so a message box, InputBox or file
-	' dialog they open is answered as well.
-	Private Shared Sub OnDialog(ByVal Name As String, ByVal Work As Action(Of Form))
-		Driver.OnForm(Name, Sub(F) F.BeginInvoke(Sub() Work(F)))
-	End Sub
-
-	' A user's scroll: the bar moves and raises Scroll.
-	Private Shared Sub Scroll(ByVal Bar As ScrollBar, ByVal Value As Integer)
-		Bar.Value = Value
-		GetType(ScrollBar).GetMethod("OnScroll", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Bar, {New ScrollEventArgs(ScrollEventType.ThumbPosition, Value)})
-	End Sub
-
 	' A user's click on a value label, which asks for a typed value.
 	Private Shared Sub ClickOn(ByVal Target As Control)
 		GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Target, {EventArgs.Empty})
@@ -36,7 +24,7 @@ Public Class CreateTests
 	' Under Mono, a file dialog is a CommonDialog+DialogForm: type the file name and press Save/Open
 	' (Cancel if the dialog refused it).
 	Private Shared Sub AnswerFileDialog(ByVal Name As String)
-		OnDialog("DialogForm", Sub(F)
+		Driver.OnForm("DialogForm", Sub(F)
 			Dim Flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
 			Dim Dialog = F.GetType().GetField("owner", Flags).GetValue(F)
 			CType(GetType(FileDialog).GetField("fileNameComboBox", Flags).GetValue(Dialog), ComboBox).Text = Name
@@ -45,16 +33,18 @@ Public Class CreateTests
 		End Sub)
 	End Sub
 
-	' The current section's points 1..count, as fractions of chord.
+	' The current section's points 1..count, as fractions of chord (on the UI thread).
+	Private Shared Function CurrentPoints() As Double(,)
+		Dim Result(Foil_Data_Count(Airfoil), 1) As Double
+		For I = 1 To Foil_Data_Count(Airfoil)
+			Result(I, 0) = Air_Foil_Data_X(I, Airfoil) / Chord(Airfoil)
+			Result(I, 1) = Air_Foil_Data_Y(I, Airfoil) / Chord(Airfoil)
+		Next
+		Return Result
+	End Function
+
 	Private Shared Function Points() As Double(,)
-		Return Driver.Read(Function()
-			Dim Result(Foil_Data_Count(Airfoil), 1) As Double
-			For I = 1 To Foil_Data_Count(Airfoil)
-				Result(I, 0) = Air_Foil_Data_X(I, Airfoil) / Chord(Airfoil)
-				Result(I, 1) = Air_Foil_Data_Y(I, Airfoil) / Chord(Airfoil)
-			Next
-			Return Result
-		End Function)
+		Return Driver.Read(AddressOf CurrentPoints)
 	End Function
 
 	' Largest gap between a point and its mirror image across the chord line.
@@ -81,13 +71,13 @@ Public Class CreateTests
 		Dim Seen As New List(Of String)
 		TypeIntoInputBox("30")
 		TypeIntoInputBox("0.5")
-		OnDialog("frmNACAGenerate4", Sub(F)
+		Driver.OnForm("frmNACAGenerate4", Sub(F)
 			Dim D = CType(F, frmNACAGenerate4)
 			ClickOn(D.Thickness)
 			ClickOn(D.MaxMean)
 			Seen.Add(D.MaxMeanPosition.Text)
-			Scroll(D.MaxMean_Bar, 200)
-			Scroll(D.MaxMeanPos_Bar, 400)
+			Driver.Scroll(D.MaxMean_Bar, 200)
+			Driver.Scroll(D.MaxMeanPos_Bar, 400)
 			Seen.Add(D.Name_Label.Text)
 			D.UpdateCalcs.PerformClick()
 		End Sub)
@@ -112,7 +102,7 @@ Public Class CreateTests
 		Assert.InRange(Driver.Read(Function() Zero_Lift(Airfoil)), -2.3, -1.9)
 
 		' Cancel leaves the previous section.
-		OnDialog("frmNACAGenerate4", Sub(F)
+		Driver.OnForm("frmNACAGenerate4", Sub(F)
 			CType(F, frmNACAGenerate4).MeanLine230.PerformClick()
 			CType(F, frmNACAGenerate4).Cancel.PerformClick()
 		End Sub)
@@ -125,7 +115,7 @@ Public Class CreateTests
 	Public Sub Naca23012AndTheFiveDigitNames()
 		Driver.Start()
 		Dim Names As New List(Of String)
-		OnDialog("frmNACAGenerate4", Sub(F)
+		Driver.OnForm("frmNACAGenerate4", Sub(F)
 			Dim D = CType(F, frmNACAGenerate4)
 			For Each R In {D.MeanLine210, D.MeanLine220, D.MeanLine240, D.MeanLine250, D.MeanLine230}
 				R.PerformClick()
@@ -150,7 +140,7 @@ Public Class CreateTests
 	Public Sub OshkoshDefaultAndChangedSettings()
 		Driver.Start()
 		Dim Lift As New List(Of String)
-		OnDialog("frmOshkosh", Sub(F)
+		Driver.OnForm("frmOshkosh", Sub(F)
 			Lift.Add(CType(F, frmOshkosh).Design_Cl.Text)
 			CType(F, frmOshkosh).UpdateCalcs.PerformClick()
 		End Sub)
@@ -161,12 +151,12 @@ Public Class CreateTests
 
 		' The angle is the design angle of attack: it moves the design lift and the pressure curve,
 		' while the section stays; the camber bar reshapes it.
-		OnDialog("frmOshkosh", Sub(F)
+		Driver.OnForm("frmOshkosh", Sub(F)
 			Dim D = CType(F, frmOshkosh)
-			Scroll(D.Angle_Bar, 600)
+			Driver.Scroll(D.Angle_Bar, 600)
 			Lift.Add(D.Design_Cl.Text)
-			Assert.Equal(Default1, Points())
-			Scroll(D.Yc_Bar, 500)
+			Assert.Equal(Default1, CurrentPoints())
+			Driver.Scroll(D.Yc_Bar, 500)
 			D.UpdateCalcs.PerformClick()
 		End Sub)
 		Driver.Run(Sub() Driver.MainForm.mnuOshkoshGenerate.PerformClick())
@@ -181,13 +171,13 @@ Public Class CreateTests
 		Driver.Start()
 		Dim Changed As Double(,) = Nothing
 		Dim Default1 As Double(,) = Nothing
-		OnDialog("frmCreate", Sub(F)
+		Driver.OnForm("frmCreate", Sub(F)
 			Dim D = CType(F, frmCreate)
 			D.Create_Button.PerformClick()
-			Default1 = Points()
-			Scroll(D.Slope_Bar, D.Slope_Bar.Value - 100)
+			Default1 = CurrentPoints()
+			Driver.Scroll(D.Slope_Bar, D.Slope_Bar.Value - 100)
 			D.Create_Button.PerformClick()
-			Changed = Points()
+			Changed = CurrentPoints()
 			D.Restore_Previous.PerformClick()
 			D.Create_Button.PerformClick()
 			D.UpdateCalcs.PerformClick()
@@ -211,12 +201,12 @@ Public Class CreateTests
 	Public Sub InverseDesignAsymmetricBranch()
 		Driver.Start()
 		Dim LeadingEdgeY As Double
-		OnDialog("frmCreate", Sub(F)
+		Driver.OnForm("frmCreate", Sub(F)
 			Dim D = CType(F, frmCreate)
 			D.mnuAirfoilDefault2.PerformClick()
 			Assert.False(Symmetric_Create_Option)
 			D.Create_Button.PerformClick()
-			Dim P = Points()
+			Dim P = CurrentPoints()
 			Dim Le = Enumerable.Range(1, 91).OrderBy(Function(I) P(I, 0)).First()
 			LeadingEdgeY = P(Le, 1)
 			D.UpdateCalcs.PerformClick()
@@ -242,7 +232,7 @@ Public Class CreateTests
 		Dim SavedTo As String = ""
 		AnswerFileDialog(Path.Combine(Driver.Folder, "Mine.apm"))
 		AnswerFileDialog(Path.Combine(Driver.Folder, "Mine.apm"))
-		OnDialog("frmCreate", Sub(F)
+		Driver.OnForm("frmCreate", Sub(F)
 			Dim D = CType(F, frmCreate)
 			D.mnuAirfoilDefault2.PerformClick()
 			D.Airfoil_Name.Text = "Mine"
