@@ -138,8 +138,8 @@ Public Class CreateTests
 
 	<Fact>
 	Public Sub OshkoshDefaultAndChangedSettings()
-		Driver.Start()
 		Dim Lift As New List(Of String)
+		Driver.Start()
 		Driver.OnForm("frmOshkosh", Sub(F)
 			Lift.Add(CType(F, frmOshkosh).Design_Cl.Text)
 			CType(F, frmOshkosh).UpdateCalcs.PerformClick()
