@@ -188,7 +188,7 @@ Form_Load_Error:
         If System.Math.Abs(Int((Thickness + 0.0001) * 100) - (Thickness * 100)) > 0.0001 Then
             Header(Airfoil) = Header(Airfoil) & "(" & FormatNumber(Thickness * 100, 1) & ")"
         Else
-            Header(Airfoil) = Header(Airfoil) & FormatNumber(Thickness * 100, 0)
+            Header(Airfoil) = Header(Airfoil) & Format(Thickness * 100, "00")
         End If
 
         Data_File(Airfoil) = Header(Airfoil) & ".dat"

@@ -101,12 +101,17 @@ Public Class CreateTests
 		' The main window analysed it: positive camber lifts at zero alpha.
 		Assert.InRange(Driver.Read(Function() Zero_Lift(Airfoil)), -2.3, -1.9)
 
-		' Cancel leaves the previous section.
+		' A thin section keeps two thickness digits; Cancel leaves the previous section.
 		Driver.OnForm("frmNACAGenerate4", Sub(F)
-			CType(F, frmNACAGenerate4).MeanLine230.PerformClick()
-			CType(F, frmNACAGenerate4).Cancel.PerformClick()
+			Dim D = CType(F, frmNACAGenerate4)
+			Driver.Scroll(D.Thickness_Bar, 60)
+			Seen.Add(D.Name_Label.Text)
+			D.MeanLine230.PerformClick()
+			Seen.Add(D.Name_Label.Text)
+			D.Cancel.PerformClick()
 		End Sub)
 		Driver.Run(Sub() Driver.MainForm.mnuNACAGenerate4.PerformClick())
+		Assert.Equal({"NACA 2406", "NACA 23006"}, Seen.Skip(2).ToArray())
 		Assert.Equal("NACA 2412", Driver.Read(Function() Header(Airfoil)))
 		Assert.Equal(51, Driver.Read(Function() Foil_Data_Count(Airfoil)))
 	End Sub
