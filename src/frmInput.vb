@@ -110,11 +110,11 @@ Friend Class frmInput
             Me.Air_Foil_File_1.Text = Me.CommonDialog1Open.FileName
             Data_File(Airfoil) = Me.Air_Foil_File_1.Text
             RealFileName = Me.Air_Foil_File_1.Text
-            ' Scans back to the last backslash (92). "C:\foils\a.dat" gives "C:\foils\", with the
-            ' trailing backslash kept.
+            ' Scans back to the last backslash (92) or slash (47). "C:\foils\a.dat" gives "C:\foils\", with the
+            ' trailing separator kept.
             N = Len(RealFileName)
             CI = Asc(Mid(RealFileName, N, 1))
-            Do While Not CI = 92
+            Do While Not (CI = 92 Or CI = 47)
                 N = N - 1
                 CI = Asc(Mid(RealFileName, N, 1))
             Loop
@@ -615,6 +615,7 @@ DeleteLine_Click_Error:
         DrawTheLocation_DataGridView_Control(DataGridView1.CurrentRow.Index + 1)
     End Sub
     Private Sub DataGridView1_Scroll(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles DataGridView1.Scroll
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub ' Mono raises Scroll on every resize, before any row is current
         DrawTheAirfoil_DataGridView_Control()
         DrawTheLocation_DataGridView_Control(DataGridView1.CurrentRow.Index + 1)
     End Sub
@@ -745,7 +746,7 @@ ErrHandler:
     End Sub
     Public Sub ResetFocus_DataGridView_Control()
         DataGridView1.FirstDisplayedScrollingRowIndex = 0
-        DataGridView1.CurrentCell = DataGridView1.FirstDisplayedCell
+        DataGridView1.CurrentCell = DataGridView1(0, DataGridView1.FirstDisplayedScrollingRowIndex) ' Mono gives no FirstDisplayedCell before the form is shown
     End Sub
     Private Sub UpdateCalcs_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles UpdateCalcs.Click
         Dim MsgValue As Integer, N As Integer

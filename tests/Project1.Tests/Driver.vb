@@ -123,6 +123,23 @@ Friend Module Driver
 		GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Target, {EventArgs.Empty})
 	End Sub
 
+	''' <summary>Answers the next file dialog (Mono's CommonDialog form) as a user would: types the name and presses its OK button.</summary>
+	''' A step for the form that opened it is queued only now, as that form counts as shown while it waits.
+	Public Sub OnFileDialog(ByVal FileName As String, Optional ByVal ThenForm As String = Nothing, Optional ByVal ThenWork As Action(Of Form) = Nothing)
+		OnForm("DialogForm", Sub(f)
+			f.Controls.OfType(Of ComboBox)().First(Function(C) C.GetType() Is GetType(ComboBox) AndAlso C.DropDownStyle = ComboBoxStyle.DropDown).Text = FileName
+			CType(f.AcceptButton, Button).PerformClick()
+			If ThenWork IsNot Nothing Then OnFormOnTop(ThenForm, ThenWork)
+		End Sub)
+	End Sub
+
+	''' <summary>Queues a step for that form that waits until no window it raised (a message box, say) is open over it.</summary>
+	Public Sub OnFormOnTop(ByVal FormName As String, ByVal Work As Action(Of Form))
+		OnForm(FormName, Sub(f)
+			If Application.OpenForms.Cast(Of Form)().Last(Function(O) O.Visible) Is f Then Work(f) Else OnFormOnTop(FormName, Work)
+		End Sub)
+	End Sub
+
 	Public Sub WaitFor(ByVal Condition As Func(Of Boolean), Optional ByVal Seconds As Integer = 60)
 		Dim Until As Date = Now.AddSeconds(Seconds)
 		Do Until Condition()
