@@ -50,6 +50,8 @@ Friend Class frmInput
         Me.Top = ((Form1.Top + 20))
         Me.Left = ((Form1.Left + 20))
         DataGridView1.RowCount = 250
+        Header_Save = Header(Airfoil)
+        Foil_Data_Count_Save = Foil_Data_Count(Airfoil)
 
         If Foil_Data_Count(Airfoil) = 0 Then 'Initial size is 250
             For I = 1 To 250
@@ -57,8 +59,6 @@ Friend Class frmInput
                 DataGridView1(1, I - 1).Value = ""
             Next I
         Else
-            Header_Save = Header(Airfoil)
-            Foil_Data_Count_Save = Foil_Data_Count(Airfoil)
             For I = 1 To Foil_Data_Count(Airfoil)
                 Air_Foil_Data_X_Save(I) = Air_Foil_Data_X(I, Airfoil)
                 Air_Foil_Data_Y_Save(I) = Air_Foil_Data_Y(I, Airfoil)

@@ -81,6 +81,10 @@ Public Class FileTests
 	<Fact>
 	Public Sub TextInLineTwoIsRefused()
 		StartTrial()
+		' A section opened over another, then closed, must not come back with the refused file's Cancel.
+		OpenPlain()
+		OpenPlain()
+		Driver.Run(Sub() Driver.MainForm.mnuResetAll.PerformClick())
 		File.WriteAllLines("text.dat", {"NACA 0012", "x y", "1.0 0.0"})
 		Dim Rows As Integer
 		OpenThrough(Function() Driver.MainForm.mnuFileOpen, "text.dat", Sub(F)
