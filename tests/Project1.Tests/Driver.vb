@@ -133,10 +133,14 @@ Friend Module Driver
 		End Sub)
 	End Sub
 
-	''' <summary>Queues a step for that form that waits until no window it raised (a message box, say) is open over it.</summary>
+	''' <summary>
+	''' Queues a step for that form that waits until no window it raised (a message box, say) is open
+	''' over it, and none was answered since the step was queued (the code that raised it goes on).
+	''' </summary>
 	Public Sub OnFormOnTop(ByVal FormName As String, ByVal Work As Action(Of Form))
+		Dim Answered = Messages.Count
 		OnForm(FormName, Sub(f)
-			If Application.OpenForms.Cast(Of Form)().Last(Function(O) O.Visible) Is f Then Work(f) Else OnFormOnTop(FormName, Work)
+			If Messages.Count = Answered AndAlso Application.OpenForms.Cast(Of Form)().Last(Function(O) O.Visible) Is f Then Work(f) Else OnFormOnTop(FormName, Work)
 		End Sub)
 	End Sub
 
