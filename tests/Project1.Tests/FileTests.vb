@@ -4,6 +4,18 @@ Option Explicit On
 ''' <summary>The File jobs (issue 4) on small files written here: a NACA 0012 of 61 points in each format.</summary>
 <Collection("Program")>
 Public Class FileTests
+	Implements IDisposable
+
+	' Under Mono a form left to the finalizer can throw as the test process ends: the file dialog's
+	' window (owned by frmInput) and frmInput are disposed on the UI thread after each test.
+	Public Sub Dispose() Implements IDisposable.Dispose
+		Driver.Run(Sub()
+			Dim Input = Global.Project1.My.MyProject.Forms.frmInput
+			Dim Window = GetType(CommonDialog).GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).First(Function(F) GetType(Form).IsAssignableFrom(F.FieldType))
+			CType(Window.GetValue(Input.CommonDialog1Open), Form).Dispose()
+			Global.Project1.My.MyProject.Forms.frmInput = Nothing
+		End Sub)
+	End Sub
 	' The section from the trailing edge over the upper surface round to the trailing edge, x/c and y/c.
 	Private Shared Function Naca0012() As List(Of PointF)
 		Dim Upper As New List(Of PointF)
