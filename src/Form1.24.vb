@@ -31,9 +31,9 @@ Partial Friend Class Form1
             Dim dfile As String = Data_File(Airfoil)
             Dim n As Integer = Len(dfile)
             Dim x As Integer = Asc(Mid(dfile, n, 1))
-            ' This scans back from the end of the path to the last backslash (character 92).
+            ' This scans back from the end of the path to the last backslash or slash (92 or 47).
             ' Results_Directory keeps that trailing backslash.
-            Do Until (x = 92) : n -= 1 : x = Asc(Mid(dfile, n, 1)) : Loop
+            Do Until (x = 92 Or x = 47) : n -= 1 : x = Asc(Mid(dfile, n, 1)) : Loop
             Results_Directory = Mid(dfile, 1, n)
 
             FileName = CommonDialog1Save.FileName

@@ -42,13 +42,13 @@ Partial Friend Class Form1
             Data_File(Airfoil) = CommonDialog1Save.FileName
         End If
 
-        ' Walks back from the end to the last character code 92 (backslash) and keeps the path
+        ' Walks back from the end to the last character code 92 or 47 (backslash or slash) and keeps the path
         ' up to and including it. For example, "C:\Res\a.txt" gives "C:\Res\". The next save
         ' dialog then opens in that folder.
         Data_File_Temp = Data_File(Airfoil)
         i = Len(Data_File_Temp)
         i2 = Asc(Mid(Data_File_Temp, i, 1))
-        Do Until i2 = 92
+        Do Until i2 = 92 Or i2 = 47
             i = i - 1
             i2 = Asc(Mid(Data_File_Temp, i, 1))
         Loop

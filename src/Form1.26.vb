@@ -28,9 +28,9 @@ Partial Friend Class Form1
             File_Path = Data_File(Airfoil)
             Character_Position = Len(File_Path)
             Character_Code = Asc(Mid(File_Path, Character_Position, 1))
-            ' 92 is the backslash. Walking back from the end leaves Airfoil_Directory holding the
+            ' 92 is the backslash, 47 the slash. Walking back from the end leaves Airfoil_Directory holding the
             ' folder with its trailing separator, and SaveDirectoryInformation writes it as is.
-            Do Until Character_Code = 92
+            Do Until Character_Code = 92 Or Character_Code = 47
                 Character_Position = Character_Position - 1
                 Character_Code = Asc(Mid(File_Path, Character_Position, 1))
             Loop

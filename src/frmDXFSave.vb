@@ -42,9 +42,9 @@ Friend Class frmDXFSave
         Dim s As String = Data_File(Airfoil)
         j_index = Len(s)
         Dim strChar As Integer = Asc(Mid(s, j_index, 1))
-        ' Walks back from the end of the chosen path to the last backslash (code 92), so
+        ' Walks back from the end of the chosen path to the last backslash or slash (code 92 or 47), so
         ' Airfoil_Directory keeps the folder with its trailing backslash.
-        Do Until strChar = 92
+        Do Until strChar = 92 Or strChar = 47
             j_index = j_index - 1
             strChar = Asc(Mid(s, j_index, 1))
         Loop
