@@ -340,6 +340,8 @@ ErrorHandler:
         Dim PageArea As Rectangle
 
         Bmp = New Bitmap(Big_Picture.Width - 10, Big_Picture.Height - 10)
+        ' A new Bitmap has no resolution under Mono (0 dpi); the framework gives the screen's 96.
+        Bmp.SetResolution(96, 96)
         PageArea = e.PageBounds
         PrintResolutionX = Bmp.HorizontalResolution
         PrintResolutionY = Bmp.VerticalResolution

@@ -135,7 +135,9 @@ ErrorHandler:
         If Foil_Data_Count(Airfoil) Then
 
             File_Name = Header(Airfoil)
-            Big_Picture.Image = My.Computer.Clipboard.GetImage()
+            ' Display draws the view that is shown and leaves it on the clipboard, which a print or
+            ' a table may have cleared.
+            Display()
             Me.Refresh()
 
             CommonDialog1Save.FileName = File_Name
@@ -174,8 +176,6 @@ ErrorHandler:
                 ElseIf CommonDialog1Save.FilterIndex = 3 Then
                     Bit_Map.Save(File_Name, System.Drawing.Imaging.ImageFormat.Gif)
                 End If
-
-                My.Computer.Clipboard.Clear()
             End If
         Else
         End If

@@ -125,8 +125,9 @@ Module Routines
 			End If
 			Dim Info As New ProcessStartInfo(Target)
 			Info.UseShellExecute = True
-			' Mono's shell start hands documents to no opener on Linux; there the desktop's opener is xdg-open.
-			If Environment.OSVersion.Platform = PlatformID.Unix Then Info = New ProcessStartInfo("xdg-open", """" & Target & """") With {.UseShellExecute = False}
+			' Mono's shell start hands documents to no opener on Linux; there the desktop's opener is xdg-open,
+			' which takes a file by its full path ("C:\..." alone reads as a URL scheme).
+			If Environment.OSVersion.Platform = PlatformID.Unix Then Info = New ProcessStartInfo("xdg-open", """" & If(System.IO.File.Exists(Target), System.IO.Path.GetFullPath(Target), Target) & """") With {.UseShellExecute = False}
 			If lpParameters <> "" Then Info.Arguments = lpParameters
 			If lpOperation <> "" Then Info.Verb = lpOperation
 			Process.Start(Info)

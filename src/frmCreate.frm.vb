@@ -188,6 +188,7 @@ Create_Airfoil_Error:
 
         Exit Sub
 open_file_error: 
+		FileClose(1)
     End Sub
 	
 	Public Sub mnuFileSave_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuFileSave.Click

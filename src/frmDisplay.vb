@@ -256,6 +256,7 @@ Partial Public Class frmDisplay
                 End If
             End If
             frmResultsSpecific.Visible = True
+            frmResultsSpecific.BringToFront()
         End If
         Exit Sub
 Error_Renamed:
@@ -318,6 +319,7 @@ Error_Renamed:
                 End If
             End If
             frmResultsSpecific.Visible = True
+            frmResultsSpecific.BringToFront()
         End If
         Exit Sub
 Error_Renamed:

@@ -228,7 +228,7 @@ ErrorHandler:
 
 		' An empty or non-numeric entry makes CDbl throw, which goes to the handler.
 		Dim Temp As Double = CDbl(InputBox("Displacement"))
-		If Temp <= 8 Then Camber_Change(Temp)
+		If Temp >= 0 And Temp <= 8 Then Camber_Change(Temp)
 
 		Exit Sub
 
@@ -253,8 +253,8 @@ ErrorHandler:
 		On Error GoTo ErrorHandler
 
 		Dim Temp As Double = CDbl(InputBox("Chord Position"))
-		' 80 is the reachable top of MaxMeanPos_Bar (809 - 10 + 1 = 800 tenths).
-		If Temp > 80 Then Exit Sub
+		' 0 and 80 are the reachable ends of MaxMeanPos_Bar (809 - 10 + 1 = 800 tenths).
+		If Temp < 0 Or Temp > 80 Then Exit Sub
 		MaxMeanPosition_Mod(1, Airfoil) = Temp
 		Show_Settings()
 		Calculate()

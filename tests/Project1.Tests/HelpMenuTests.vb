@@ -43,7 +43,7 @@ Public Class HelpMenuTests
 		Driver.Start()
 		File.WriteAllText("C:\AeroFoilData\Help\Help.htm", "<html></html>")
 		Dim Page = HandedToOpener(Sub() Driver.Run(Sub() Driver.MainForm.mnuHelp.PerformClick()))
-		Assert.Equal({"C:\AeroFoilData\Help\Help.htm"}, Page)
+		Assert.Equal({Driver.Folder & "/C:\AeroFoilData\Help\Help.htm"}, Page)
 
 		Dim Mail = HandedToOpener(Sub() Driver.Run(Sub() Driver.MainForm.mnuTechSupport.PerformClick())).Single()
 		Assert.StartsWith("mailto:support@vendor.example?subject=", Mail)
