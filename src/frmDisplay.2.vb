@@ -492,6 +492,7 @@ L0:
 		' This bitmap only supplies the size and DPI used for scaling. It is replaced by the
 		' clipboard image below, so the printed size follows Picture1's size minus 10 pixels.
 		Dim BMP As Bitmap = New Bitmap(Picture1.Width - 10, Picture1.Height - 10)
+		BMP.SetResolution(96, 96)
 		
 		Dim rect As Rectangle = e.PageBounds
 		Dim HorizontalDPI, VerticalDPI As Single

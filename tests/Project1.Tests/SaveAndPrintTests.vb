@@ -3,7 +3,7 @@ Option Explicit On
 
 Imports System.Text.RegularExpressions
 
-''' <summary>File > Save and File > Print (issue 15), in a copy that the licence check has let save and print.</summary>
+''' <summary>File > Save, File > Print and the graph window's Print (issues 15, 19), in a copy that the licence check has let save and print.</summary>
 <Collection("Program")>
 Public Class SaveAndPrintTests
 
@@ -99,21 +99,33 @@ Public Class SaveAndPrintTests
 	End Sub
 
 	<Fact>
-	Public Sub PrintDrawsTheShownSectionOnThePage()
+	Public Sub PrintDrawsTheShownSectionAndTheGraphOnThePage()
 		StartRegisteredWithNaca2412()
 		' No printer is needed: in the print dialog, the document's page is drawn on a 100 dpi
-		' landscape letter picture through the handler that File > Print joined to it.
+		' landscape letter picture through the handler that the Print item joined to it.
 		Dim Page As New Bitmap(1100, 850)
 		Page.SetResolution(100, 100)
-		Driver.OnForm("DialogForm", Sub(f)
+		Dim Dialog As PrintDialog = Driver.MainForm.PrintDialog1
+		Dim DrawPage As Action(Of Form) = Sub(f)
 			Using G = Graphics.FromImage(Page)
 				G.Clear(Color.White)
 				Dim Raise = GetType(Printing.PrintDocument).GetMethod("OnPrintPage", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-				Raise.Invoke(Driver.MainForm.PrintDialog1.Document, {New Printing.PrintPageEventArgs(G, New Rectangle(100, 100, 900, 650), New Rectangle(0, 0, 1100, 850), Nothing)})
+				Raise.Invoke(Dialog.Document, {New Printing.PrintPageEventArgs(G, New Rectangle(100, 100, 900, 650), New Rectangle(0, 0, 1100, 850), Nothing)})
 			End Using
 			f.DialogResult = DialogResult.Cancel
-		End Sub)
+		End Sub
+		Driver.OnForm("DialogForm", DrawPage)
 		Driver.Run(Sub() Driver.MainForm.mnuPrint.PerformClick())
+		Assert.True(Drawn(Page) > 500)
+
+		' The graph window of View > Alpha Plot prints its graph the same way.
+		Driver.OnForm("frmDisplay", Sub(f)
+			Dialog = CType(f, frmDisplay).PrintDialog1
+			Driver.OnForm("DialogForm", DrawPage)
+			CType(f, frmDisplay).mnuPrint.PerformClick()
+			f.Close()
+		End Sub)
+		Driver.Run(Sub() Driver.MainForm.mnuGraphVsAlpha.PerformClick())
 		Assert.DoesNotContain(Driver.Messages, Function(M) M.Contains("Error number"))
 		Assert.True(Drawn(Page) > 500)
 	End Sub
