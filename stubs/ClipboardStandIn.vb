@@ -1,6 +1,7 @@
 ' Stand-in for the image part of My.Computer.Clipboard. Under Mono an image put on the clipboard
 ' comes back as Nothing, and the program draws every picture by putting a bitmap there and reading
-' it back. This keeps the image in the process; text still goes to the real clipboard.
+' it back. This keeps a copy of the image in the process and hands out a new copy on each read, as
+' a real clipboard does; text still goes to the real clipboard.
 Option Strict Off
 Option Explicit On
 
@@ -20,11 +21,12 @@ Namespace My
 		Private Image As System.Drawing.Image
 
 		Public Sub SetImage(ByVal NewImage As System.Drawing.Image)
-			Image = NewImage
+			Image = CType(NewImage.Clone(), System.Drawing.Image)
 		End Sub
 
 		Public Function GetImage() As System.Drawing.Image
-			Return Image
+			If Image Is Nothing Then Return Nothing
+			Return CType(Image.Clone(), System.Drawing.Image)
 		End Function
 
 		Public Sub Clear()
