@@ -234,6 +234,7 @@ AllErrors:
         Dim bmp As Bitmap
         Dim contxt As BufferedGraphicsContext
         Dim doubleBuffer As BufferedGraphics
+        Dim targetGraphics As Graphics
 
         On Error GoTo AllErrors
         MyBrush = New SolidBrush(Color.White)
@@ -243,7 +244,8 @@ AllErrors:
         contxt = BufferedGraphicsManager.Current
         ' The whole picture is composed off-screen and shown with one Render, so partial drawing
         ' is never visible.
-        doubleBuffer = contxt.Allocate(Big_Picture.CreateGraphics, Big_Picture.DisplayRectangle)
+        targetGraphics = Big_Picture.CreateGraphics
+        doubleBuffer = contxt.Allocate(targetGraphics, Big_Picture.DisplayRectangle)
         ' lines below will write to backbuffer (bufferedG1)
         doubleBuffer.Graphics.FillRectangle(MyBrush, New Rectangle(0, 0, Big_Picture.Width, Big_Picture.Height)) 'Sets the background color to white
         Display_Header(doubleBuffer)
@@ -306,7 +308,7 @@ AllErrors:
             SurfaceVelocityResultsDisplay(doubleBuffer)
         End If
         ' puts everything currently on backbuffer (bufferedG1) to the screen
-        doubleBuffer.Render(Big_Picture.CreateGraphics())
+        doubleBuffer.Render(targetGraphics)
         'Copy image to clipboard
         bmp = New Bitmap(Big_Picture.Width - 10, Big_Picture.Height - 10)
         ' The screen is updated before the clipboard is touched, so a clipboard failure jumps to
@@ -323,10 +325,14 @@ AllErrors:
         Big_Picture.Update()
         ' free the BufferedGraphics, bufferedG1/2 and their related Graphics objs
         doubleBuffer.Dispose()
+        targetGraphics.Dispose()
         MyBrush.Dispose()
         Exit Sub
 
 AllErrors:
+        If doubleBuffer IsNot Nothing Then doubleBuffer.Dispose()
+        If targetGraphics IsNot Nothing Then targetGraphics.Dispose()
+        If MyBrush IsNot Nothing Then MyBrush.Dispose()
         MsgBox("Error number " & Str(Err.Number) & " has occured in the Display subroutine." & vbCrLf & "Please report all errors to support@wingworks.example")
 
     End Sub
@@ -353,7 +359,12 @@ AllErrors:
         On Error GoTo AllErrors
 
         ' When several streamlines are selected, the header is left out entirely.
-        If mnuSmoothSelected = True Then Exit Sub ' Don't display airfoil header if multiple streamlines are selected
+        If mnuSmoothSelected = True Then ' Don't display airfoil header if multiple streamlines are selected
+            MyFont.Dispose()
+            MyStringFormat.Dispose()
+            MyBrush.Dispose()
+            Exit Sub
+        End If
         OutputString = Header(Airfoil)
         If mnuWing.Checked Then
             ' Airfoil index 0 is the root and 1 is the MAC. Any other index is labelled tip.
@@ -447,6 +458,9 @@ AllErrors:
         Exit Sub
 
 AllErrors:
+        MyFont.Dispose()
+        MyStringFormat.Dispose()
+        MyBrush.Dispose()
 
         MsgBox("Error number " & Str(Err.Number) & " has occured in the Display_Header subroutine." & vbCrLf & "Please report all errors to support@wingworks.example")
 
