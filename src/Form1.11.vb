@@ -42,7 +42,7 @@ Partial Class Form1
             CY2_rotated = -y_rotated * Scale_Factor + Center_Y
 
             If mnuShowAirfoilPoints.Checked = True Then
-                drawingBuffer.Graphics.FillEllipse(brush1, New Rectangle(CInt(CX_rotated - Circle_Screen_Small / 2), CInt(CY_rotated - Circle_Screen_Small / 2), CInt(Circle_Screen_Small), CInt(Circle_Screen_Small)))
+                drawingBuffer.Graphics.FillEllipse(brush1, New Rectangle(CInt(CX2_rotated - Circle_Screen_Small / 2), CInt(CY2_rotated - Circle_Screen_Small / 2), CInt(Circle_Screen_Small), CInt(Circle_Screen_Small)))
             End If
 
             drawingBuffer.Graphics.DrawLine(Pen1, CX_rotated, CY_rotated, CX2_rotated, CY2_rotated)
