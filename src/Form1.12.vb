@@ -126,6 +126,7 @@ ERROR_LABEL:
         MsgBox("Error number " & Str(Err.Number) & " has occured in the " & _
         "Pressure_Draw subroutine." & vbCrLf & _
         "Please report all errors to support@company.example")
+        Ink_Color.Dispose()
     End Sub
 
 #End Region
