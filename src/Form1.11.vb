@@ -59,6 +59,8 @@ Partial Class Form1
         Exit Sub
 
 Error_Handler:
+        Pen1.Dispose()
+        brush1.Dispose()
 
         MsgBox("Error number " & Str(Err.Number) & " has occured in the Airfoil_Draw subroutine." & vbNewLine & "Please report all errors to bugs@wingtools.example")
 
@@ -104,6 +106,8 @@ Error_Handler:
         Exit Sub
 
 Error_Handler:
+        brush1.Dispose()
+        Airfoil_Object.Dispose()
 
     End Sub
 
@@ -284,6 +288,7 @@ Error_Handler:
         Exit Sub
 
 Error_Handler:
+        Pen3.Dispose()
 
         MsgBox("Error number " & Str(Err.Number) & " has occured in the Boundary_Draw subroutine." & vbNewLine & "Please report all errors to bugs@wingtools.example")
 

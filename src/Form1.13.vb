@@ -161,14 +161,14 @@ Partial Class Form1
                 TransitionGraphics(Airfoil, S_Low, AF_R, Press_Point, Dy, Velocity)
                 X0 = CInt(AF_R / Chord(Airfoil) * Scale_Factor) + Center_X       'raw x screen pixel
                 Y1 = CInt(-(Press_Point / Chord(Airfoil)) * Scale_Factor) + Center_Y          'raw y screen pixel
-                drawingBuffer.Graphics.FillEllipse(Red, New Rectangle(X0 - Circle_Screen_Large / 2, Y1 - Circle_Screen_Large / 2, Circle_Screen_Medium, Circle_Screen_Medium))
+                drawingBuffer.Graphics.FillEllipse(Red, New Rectangle(X0 - Circle_Screen_Medium / 2, Y1 - Circle_Screen_Medium / 2, Circle_Screen_Medium, Circle_Screen_Medium))
             End If
 
             If S_Up < Airfoil_Surface(2 * Foil_Data_Count(Airfoil) - 1, Airfoil) Then
                 TransitionGraphics(Airfoil, S_Up, AF_R, Press_Point, Dy, Velocity)
                 X0 = CInt(AF_R / Chord(Airfoil) * Scale_Factor) + Center_X      'raw x screen pixel
                 Y1 = CInt(-(Press_Point / Chord(Airfoil)) * Scale_Factor) + Center_Y       'raw y screen pixel
-                drawingBuffer.Graphics.FillEllipse(Blue, New Rectangle(X0 - Circle_Screen_Large / 2, Y1 - Circle_Screen_Large / 2, Circle_Screen_Medium, Circle_Screen_Medium))
+                drawingBuffer.Graphics.FillEllipse(Blue, New Rectangle(X0 - Circle_Screen_Medium / 2, Y1 - Circle_Screen_Medium / 2, Circle_Screen_Medium, Circle_Screen_Medium))
             End If
 
             If SepUp < Airfoil_Surface(2 * Foil_Data_Count(Airfoil) - 1, Airfoil) Then
@@ -192,6 +192,15 @@ Partial Class Form1
         Exit Sub
 L0:     MsgBox("Error number " & Str(Err.Number) & " has occured in the pressure_Draw2 subroutine." & vbNewLine &
         "Please report all errors to support@wingtools.example")
+        C.Dispose()
+        P.Dispose()
+        V.Dispose()
+        GraphBrush.Dispose()
+        Red.Dispose()
+        Blue.Dispose()
+        Black.Dispose()
+        F.Dispose()
+        S.Dispose()
         Exit Sub                'retun to graphics does not draw
 
     End Sub
