@@ -199,7 +199,7 @@ Partial Friend Class Form1
         ' With smoothing selected only the curve is drawn, and the stagnation dot and viscous
         ' markers are skipped.
         If mnuSmoothSelected = True Then
-            Exit Sub
+            GoTo Release_Drawing_Objects
         End If
 
         ' The stagnation dot sits on the airfoil profile, not on the velocity curve.
@@ -252,11 +252,11 @@ Partial Friend Class Form1
 
                 B_Vel_Screen_Y = -Contrl_Pt_B_Vel / Chord(Airfoil) * Scale_Factor + Center_Y
 
-                drawingBuffer.Graphics.FillEllipse(Red_Solid_Large_Circle, New Rectangle(Last_B_Vel_Screen_X - Circle_Screen_Large / 2, _
-                        Last_B_Vel_Screen_Y - Circle_Screen_Large / 2, Circle_Screen_Medium, Circle_Screen_Medium))
+                drawingBuffer.Graphics.FillEllipse(Red_Solid_Large_Circle, New Rectangle(Last_B_Vel_Screen_X - Circle_Screen_Medium / 2, _
+                        Last_B_Vel_Screen_Y - Circle_Screen_Medium / 2, Circle_Screen_Medium, Circle_Screen_Medium))
 
-                drawingBuffer.Graphics.FillEllipse(Red_Solid_Large_Circle, New Rectangle(Last_B_Vel_Screen_X - Circle_Screen_Large / 2, _
-                        B_Vel_Screen_Y - Circle_Screen_Large / 2, Circle_Screen_Medium, Circle_Screen_Medium))
+                drawingBuffer.Graphics.FillEllipse(Red_Solid_Large_Circle, New Rectangle(Last_B_Vel_Screen_X - Circle_Screen_Medium / 2, _
+                        B_Vel_Screen_Y - Circle_Screen_Medium / 2, Circle_Screen_Medium, Circle_Screen_Medium))
 
             End If
 
@@ -272,11 +272,11 @@ Partial Friend Class Form1
 
                 B_Vel_Screen_Y = -Contrl_Pt_B_Vel / Chord(Airfoil) * Scale_Factor + Center_Y
 
-                drawingBuffer.Graphics.FillEllipse(Blue_Solid_Large_Circle, New Rectangle(Last_B_Vel_Screen_X - Circle_Screen_Large / 2, _
-                        Last_B_Vel_Screen_Y - Circle_Screen_Large / 2, Circle_Screen_Medium, Circle_Screen_Medium))
+                drawingBuffer.Graphics.FillEllipse(Blue_Solid_Large_Circle, New Rectangle(Last_B_Vel_Screen_X - Circle_Screen_Medium / 2, _
+                        Last_B_Vel_Screen_Y - Circle_Screen_Medium / 2, Circle_Screen_Medium, Circle_Screen_Medium))
 
-                drawingBuffer.Graphics.FillEllipse(Blue_Solid_Large_Circle, New Rectangle(Last_B_Vel_Screen_X - Circle_Screen_Large / 2, _
-                        B_Vel_Screen_Y - Circle_Screen_Large / 2, Circle_Screen_Medium, Circle_Screen_Medium))
+                drawingBuffer.Graphics.FillEllipse(Blue_Solid_Large_Circle, New Rectangle(Last_B_Vel_Screen_X - Circle_Screen_Medium / 2, _
+                        B_Vel_Screen_Y - Circle_Screen_Medium / 2, Circle_Screen_Medium, Circle_Screen_Medium))
 
             End If
 
@@ -300,6 +300,7 @@ Partial Friend Class Form1
 
         End If
 
+Release_Drawing_Objects:
         Black_Pen.Dispose()
         Red_Pen.Dispose()
         Blue_Pen.Dispose()
@@ -318,6 +319,7 @@ Display_Errors:
         'error handler for bad airfoil shapes resulting in erratic velocity values
         MsgBox("Error number " & Str(Err.Number) & " has occured in the Velocity_Draw subroutine." & vbCrLf & _
             "Please report all errors to support@wingdesign.example", MsgBoxStyle.OkOnly)
+        Resume Release_Drawing_Objects
 
     End Sub
 #End Region
