@@ -115,6 +115,7 @@ Partial Friend Class Form1
         Exit Sub
 ' A zero Chord gives an infinite coordinate, which CInt rejects, so the error lands here.
 Error_Routine:
+        Gamma_Color_Code.Dispose()
         MsgBox("Error number " & Str(Err.Number) & " has occured in the Gamma_Draw subroutine." & vbCrLf & "Please report all errors to support@company.example")
     End Sub
 #End Region
