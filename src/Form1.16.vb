@@ -268,6 +268,10 @@ Partial Friend Class Form1
         'Something happened to cause an error in the GraphPolar subroutine
         error_GraphPolar:
         MsgBox("Error number " & Str(Err.Number) & " has occured in the GraphPolar subroutine." & Chr(13) & Chr(10) & "Please report all errors to support@software-vendor.example")
+        p.Dispose()
+        sb.Dispose()
+        vFont.Dispose()
+        drawFormat.Dispose()
     End Sub
 
     Public Sub GraphVelocity(ByRef e As Windows.Forms.PaintEventArgs)
@@ -369,6 +373,10 @@ Partial Friend Class Form1
         'Something happened to cause an error in the GraphVelocity subroutine
         error_GraphVelocity:
         MsgBox("Error number " & Str(Err.Number) & " has occured in the GraphVelocity subroutine." & Chr(13) & Chr(10) & "Please report all errors to support@software-vendor.example")
+        p.Dispose()
+        FontToUse.Dispose()
+        drawFormat.Dispose()
+        sb.Dispose()
     End Sub
 
 End Class
