@@ -337,6 +337,9 @@ Partial Friend Class Form1
 
 ErrorHandler:
         MsgBox("Error number " & Str(Err.Number) & " has occured in the GraphAlpha subroutine." & vbNewLine & "Please report all errors to support@wing-analysis.example")
+        AlphaBrush1.Dispose()
+        ALPHA_font.Dispose()
+        Format_Center.Dispose()
     End Sub
 
     ''' <summary>
@@ -469,6 +472,8 @@ ErrorHandler:
 
 ErrorHandler:
         MsgBox("Error number " & Str(Err.Number) & " has occured in the Plot_VS_Alpha subroutine." & vbNewLine & "Please report all errors to support@wing-analysis.example")
+        If Not Normal_Pen1 Is Nothing Then Normal_Pen1.Dispose()
+        If Not Normal_Pen2 Is Nothing Then Normal_Pen2.Dispose()
     End Sub
 
 #End Region
