@@ -44,6 +44,14 @@ Partial Friend Class Form1
 Cause_An_Error:
         Select Case Err.Number
             Case 53
+                FileClose(1)
+                Design_Directory = Current_Directory & "Design"
+                Results_Directory = Current_Directory & "Results"
+                Airfoil_Directory = "C:\"
+                ResetEverything()
+            Case Else
+                FileClose(1)
+                MsgBox("Error number " & Str(Err.Number) & " has occured in the Form1_Load subroutine.")
                 Design_Directory = Current_Directory & "Design"
                 Results_Directory = Current_Directory & "Results"
                 Airfoil_Directory = "C:\"
