@@ -13,6 +13,7 @@ Partial Friend Class Form1
         Dim Point2 As Integer
         Dim String1 As String
 		Dim String2 As String
+		Dim Decimal_Point As String = System.Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator
         Dim Text_Format As String
 
         ' Each array is filled from index 1 to 2*count-1, and the table reads only the odd entries
@@ -253,14 +254,14 @@ Partial Friend Class Form1
 				If Mid(String2, 1, 1) <> "-" Then String2 = " " & String2
 				' Blanks are added until the decimal point sits in the sixth character, so
 				' "12.345" becomes "   12.345".
-				Do While Mid(String2, 6, 1) <> "."
+				Do While InStr(String2, Decimal_Point) > 0 AndAlso InStr(String2, Decimal_Point) < 6
 					String2 = " " & String2
 				Loop 
 				String1 = String1 & String2 & Space(1)
 				
 				String2 = FormatNumber(0.3048# * Velocity(2 * Point1 - 1), 3)
 				If Mid(String2, 1, 1) <> "-" Then String2 = " " & String2
-				Do While Mid(String2, 6, 1) <> "."
+				Do While InStr(String2, Decimal_Point) > 0 AndAlso InStr(String2, Decimal_Point) < 6
 					String2 = " " & String2
 				Loop 
 				String1 = String1 & String2 & Space(1)
@@ -268,7 +269,7 @@ Partial Friend Class Form1
 				String2 = FormatNumber(Velocity_Destination(2 * Point1 - 1), 3)
 				' The pressure coefficient is aligned on its fourth character, so "-0.512" becomes
 				' " -0.512".
-				Do While Mid(String2, 4, 1) <> "."
+				Do While InStr(String2, Decimal_Point) > 0 AndAlso InStr(String2, Decimal_Point) < 4
 					String2 = " " & String2
 				Loop 
 				String1 = String1 & String2 & Space(2)
@@ -281,7 +282,7 @@ Partial Friend Class Form1
 				
 				' Blanks hold the lower-surface column in place once the upper side has run out.
 				' The viscous table is 10 characters wider.
-				String1 = Space(38)
+				String1 = Space(48)
 				If mnuViscous.Checked Then
 					String1 = String1 & Space(10)
 				End If
@@ -301,20 +302,20 @@ Partial Friend Class Form1
 				
 				String2 = FormatNumber(Velocity(2 * Point2 - 1), 3)
 				If Mid(String2, 1, 1) <> "-" Then String2 = " " & String2
-				Do While Mid(String2, 6, 1) <> "."
+				Do While InStr(String2, Decimal_Point) > 0 AndAlso InStr(String2, Decimal_Point) < 6
 					String2 = " " & String2
 				Loop 
 				String1 = String1 & String2 & Space(1)
 				
 				String2 = FormatNumber(0.3048# * Velocity(2 * Point2 - 1), 3)
 				If Mid(String2, 1, 1) <> "-" Then String2 = " " & String2
-				Do While Mid(String2, 6, 1) <> "."
+				Do While InStr(String2, Decimal_Point) > 0 AndAlso InStr(String2, Decimal_Point) < 6
 					String2 = " " & String2
 				Loop 
 				String1 = String1 & String2 & Space(1)
 				
 				String2 = FormatNumber(Velocity_Destination(2 * Point2 - 1), 3)
-				Do While Mid(String2, 4, 1) <> "."
+				Do While InStr(String2, Decimal_Point) > 0 AndAlso InStr(String2, Decimal_Point) < 4
 					String2 = " " & String2
 				Loop 
 				String1 = String1 & String2 & Space(2)
