@@ -135,9 +135,8 @@ Partial Friend Class Form1
         For X_Position_Flag = 0 To Num_Alpha
             Spelling = FormatNumber(Alpha(X_Position_Flag, Airfoil) / Degree, 2)
             ' Each value is right-aligned by padding it to a fixed column width. A value wider
-            ' than its column makes the Space count negative, and Space rejects that and jumps to
-            ' ErrHandler.
-            Threshold = Threshold & Space(2) & Space(5 - Len(Spelling)) & Spelling
+            ' than its column is written without padding.
+            Threshold = Threshold & Space(2) & Space(Math.Max(0, 5 - Len(Spelling))) & Spelling
             If mnuConstantLift.Checked Or mnuWing.Checked Then
                 Spelling = Format(Reynolds(X_Position_Flag, Airfoil), "0.00e00")
                 Threshold = Threshold & Space(8 - Len(Spelling)) & Spelling

@@ -139,9 +139,8 @@ Partial Friend Class Form1
                         ' for every section, so the root, MAC and tip tables share the same rows.
                         n1 = FormatNumber(Alpha(i, 0) / Degree, 2)
                         ' Each value is right-aligned by padding to a fixed width. A formatted
-                        ' value longer than its field gives Space a negative count, which raises
-                        ' and ends the save through the error handler.
-                        Junk = Space(5 - Len(n1)) & n1
+                        ' alpha longer than its field is written without padding.
+                        Junk = Space(Math.Max(0, 5 - Len(n1))) & n1
                         n1 = Format(Reynolds(i, 0), "0.00e+00")
                         Junk = Junk & Space(10 - Len(n1)) & n1
                         n1 = FormatNumber(Free_Stream(i, 0), 1)
@@ -295,7 +294,7 @@ Partial Friend Class Form1
                     PrintLine(1, Junk)
                     For i = 0 To Num_Alpha
                         n1 = FormatNumber(Alpha(i, j) / Degree, 2)
-                        Junk = Space(5 - Len(n1)) & n1
+                        Junk = Space(Math.Max(0, 5 - Len(n1))) & n1
                         If mnuConstantLift.Checked Then
                             n1 = Format(Reynolds(i, j), "0.00e+00")
                             Junk = Junk & Space(10 - Len(n1)) & n1
@@ -372,9 +371,10 @@ Partial Friend Class Form1
 
         ' Exit Sub keeps the normal path from falling into the handler.
         Exit Sub
-' Any runtime error ends the save with no message.
+' Any runtime error ends the save, closes the file and shows a message.
 ERROR_HANDLER:
-
+        FileClose(1)
+        MsgBox("The results file could not be saved: " & Err.Description)
         Exit Sub
 
     End Sub
