@@ -13,6 +13,7 @@ Partial Friend Class Form1
         Dim IRef As Integer
         Dim j, L As Integer
         Dim Temp_String As String
+        Dim Decimal_Point As String = System.Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator
 
         ' Any runtime error, including a negative Space width or a failed write, jumps to the
         ' label at the end. The file is left holding only what was written so far, and
@@ -308,7 +309,7 @@ Partial Friend Class Form1
                     ' Left-pads until the decimal point sits in character 6. For example,
                     ' 123.45 becomes "  123.45". The field allows at most five characters
                     ' before the point, sign space included.
-                    Do Until Mid(Temp_String_1, 6, 1) = "."
+                    Do Until InStr(Temp_String_1, Decimal_Point) = 0 Or InStr(Temp_String_1, Decimal_Point) >= 6
                         Temp_String_1 = " " & Temp_String_1
                     Loop
                     Temp_String = Temp_String & Temp_String_1 & Space(1)
@@ -316,7 +317,7 @@ Partial Friend Class Form1
                     If Mid(Temp_String_1, 1, 1) <> "-" Then Temp_String_1 = " " & Temp_String_1
                     ' Same padding with the point in character 5. For example, 37.63 becomes "
                     ' 37.63".
-                    Do Until Mid(Temp_String_1, 5, 1) = "."
+                    Do Until InStr(Temp_String_1, Decimal_Point) = 0 Or InStr(Temp_String_1, Decimal_Point) >= 5
                         Temp_String_1 = " " & Temp_String_1
                     Loop
                     Temp_String = Temp_String & Temp_String_1
@@ -324,7 +325,7 @@ Partial Friend Class Form1
                     ' Pressure coefficient gets no sign space; padding alone puts the point in
                     ' character 4. For example, "-1.234" becomes " -1.234" and "0.500" becomes
                     ' "  0.500".
-                    Do Until Mid(Temp_String_1, 4, 1) = "."
+                    Do Until InStr(Temp_String_1, Decimal_Point) = 0 Or InStr(Temp_String_1, Decimal_Point) >= 4
                         Temp_String_1 = " " & Temp_String_1
                     Loop
                     Temp_String = Temp_String & Temp_String_1
@@ -350,6 +351,7 @@ Partial Friend Class Form1
 
         Exit Sub
 Err_mnuFileSaveSurface_Click:
+        MsgBox("The surface results could not be saved: " & Err.Description, MsgBoxStyle.Exclamation)
     End Sub
 
 End Class
