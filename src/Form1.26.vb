@@ -40,6 +40,7 @@ Partial Friend Class Form1
         End If
         Exit Sub
 Err_Renamed:
+        Cancel_Button_Set = True
         Select Case Err.Number
             Case 1 To 32000
                 MsgBox("The preliminary file name is created using the Airfoil title lines." & vbCrLf & "One or more may contain characters which are invalid in a file name.")
@@ -106,6 +107,8 @@ Err_Renamed:
         SaveDirectoryInformation()
         Exit Sub
 Err_Renamed:
+        FileClose(1)
+        MsgBox("The airfoil file could not be written." & vbCrLf & Err.Description)
         Exit Sub
     End Sub
     <System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Globalization", "CA1303")> _
@@ -137,6 +140,8 @@ Err_Renamed:
         SaveDirectoryInformation()
         Exit Sub
 Err_Renamed:
+        FileClose(1)
+        MsgBox("The airfoil file could not be written." & vbCrLf & Err.Description)
         Exit Sub
     End Sub
     <System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Globalization", "CA1303")> _
@@ -166,6 +171,8 @@ Err_Renamed:
         SaveDirectoryInformation()
         Exit Sub
 Err_Renamed:
+        FileClose(1)
+        MsgBox("The airfoil file could not be written." & vbCrLf & Err.Description)
         Exit Sub
     End Sub
     Public Sub mnuAirfoilSaveDXF_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuAirfoilSaveDXF.Click

@@ -205,6 +205,7 @@ Friend Class frmDXFSave
         Form1.SaveDirectoryInformation()
         Exit Sub
 Err_Renamed: 
+        FileClose(1)
         ' Every error numbered 1 to 32000 shows this file-name message. Other numbers end the
         ' routine silently.
         Select Case Err.Number
