@@ -75,7 +75,7 @@ ErrorHandler:
 
         Dim Index As Integer
 
-        Big_Picture.Image = My.Computer.Clipboard.GetImage()
+        If Foil_Data_Count(Airfoil) <> 0 Then Big_Picture.Image = My.Computer.Clipboard.GetImage()
 
         Me.Refresh()
 

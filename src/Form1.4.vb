@@ -437,7 +437,9 @@ ErrorHandler:
 
 	Sub mnuAbout_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuAbout.Click
 		' GetImage gives Nothing when the clipboard holds no image, which clears the picture.
-		Big_Picture.Image = My.Computer.Clipboard.GetImage
+		If Foil_Data_Count(Airfoil) <> 0 Then
+			Big_Picture.Image = My.Computer.Clipboard.GetImage
+		End If
 
 		Me.Refresh()
 		frmAbout.ShowDialog()
@@ -451,7 +453,7 @@ ErrorHandler:
 	End Sub
 
 	Sub mnuRegister_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuRegister.Click
-		' Unlike About, the picture is replaced only when a foil is loaded.
+		' As in About, the picture is replaced only when a foil is loaded.
 		If Foil_Data_Count(Airfoil) <> 0 Then
 			Big_Picture.Image = My.Computer.Clipboard.GetImage
 			Me.Refresh()
