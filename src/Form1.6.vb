@@ -260,9 +260,15 @@ Partial Friend Class Form1
         ' with a fairly normal amount of washout.
         While (j < (Num_Alpha + 1))
 
-            ' New_Lift_Coef is not updated inside this loop. New_Alpha ends as the last swept
-            ' angle whose lift exceeds the bracketing value, not necessarily the peak.
-            If Lift_Coef(j, 0) > New_Lift_Coef Then New_Alpha = Alpha(j, 0)
+            ' New_Lift_Coef is raised as higher lift is found, so New_Alpha ends as the swept
+            ' angle with the peak lift.
+            If Lift_Coef(j, 0) > New_Lift_Coef Then
+
+                New_Alpha = Alpha(j, 0)
+
+                New_Lift_Coef = Lift_Coef(j, 0)
+
+            End If
 
             j = j + 1
 
