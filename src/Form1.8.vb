@@ -377,7 +377,7 @@ ErrorHandler:
             D_Y = Air_Foil_Data_Y(I, L) - Air_Foil_Data_Y(I + 1, L)
             Inviscid_Pitch = Inviscid_Pitch - P * ( _
                  (Control_X(I, L) - XT) * D_X _
-              - (Control_Y(I, L) - YT) * D_Y)
+              + (Control_Y(I, L) - YT) * D_Y)
             Conversion_Index = Conversion_Index + 2
         Next I
 
