@@ -279,7 +279,7 @@ On_to_Stage_4:
             If Index2 = Last Then Exit Sub
             ' Delta_S is reused here as a slope of thickness per surface distance. The stations
             ' between separation and Last are filled linearly with it.
-            Delta_S = (BL_Thickness(Last) - BL_Thickness(Index2 - Step_Factor)) / Abs(Airfoil_Surface(Last, L) - Airfoil_Surface(Index2, L))
+            Delta_S = (BL_Thickness(Last) - BL_Thickness(Index2 - Step_Factor)) / Abs(Airfoil_Surface(Last, L) - Airfoil_Surface(Index2 - Step_Factor, L))
             Do While Index2 <> Last
                 BL_Thickness(Index2) = BL_Thickness(Index2 - Step_Factor) + Delta_S * Abs(Airfoil_Surface(Index2, L) - Airfoil_Surface(Index2 - Step_Factor, L))
                 Index2 = Index2 + Step_Factor
