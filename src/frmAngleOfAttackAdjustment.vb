@@ -225,6 +225,7 @@ BarChangeErrHandler:
 		If Min_Select.Checked = True Then
 			Num_AoA = InputBox("Minimum Angle of Attack")
 			If (Num_AoA >= -8) And (Num_AoA <= 18) Then
+				If Num_AoA > (Angle(New_Num_Alpha) - 4) Then Num_AoA = Angle(New_Num_Alpha) - 4
 				' The bar is set before the angle is stored. The accepted ranges -8 to 18 and -4
 				' to 32 map to bar values 0 to 2600 and 400 to 4000.
 				Angle_Change_Bar.Value = 800 + 100 * Num_AoA
@@ -237,6 +238,7 @@ BarChangeErrHandler:
 		Else
 			Num_AoA = InputBox("Maximum Angle of Attack")
 			If (Num_AoA >= -4) And (Num_AoA <= 32) Then
+				If Num_AoA < (Angle(0) + 4) Then Num_AoA = Angle(0) + 4
 				Angle_Change_Bar.Value = 800 + 100 * Num_AoA
 				Angle(New_Num_Alpha) = Num_AoA
 				Angle_Display.Text = FormatNumber(Angle(New_Num_Alpha), 2)
@@ -290,7 +292,7 @@ ClickErrHandler:
 
         min = Pitch_Mom_25(0, 0)
         For cambers = 0 To Num_Airfoil - 1
-            For Alpha_Index = 1 To Num_Alpha
+            For Alpha_Index = 0 To Num_Alpha
                 If Pitch_Mom_25(Alpha_Index, cambers) < min Then min = Pitch_Mom_25(Alpha_Index, cambers)
             Next Alpha_Index
         Next cambers
@@ -369,8 +371,8 @@ ClickErrHandler:
             Next index
         End If
 
-        min = Lift_Coef(index, 0) ' Set Initial Values To Smallest
-        max = Lift_Coef(index, 0) ' And Largest.
+        min = Lift_Coef(0, 0) ' Set Initial Values To Smallest
+        max = Lift_Coef(0, 0) ' And Largest.
         For cambers = 0 To Num_Airfoil - 1
             For Alpha_Index = 0 To Num_Alpha
                 If Lift_Coef(Alpha_Index, cambers) < min Then min = Lift_Coef(Alpha_Index, cambers)
