@@ -259,7 +259,7 @@ Handle_Error:
 		If (temp >= 3.4 And temp <= 150) Then
 			' Miles per hour times 5280/3600 gives ft/sec. 60 mph is 88 ft/sec, a bar value of
 			' 4400.
-			MinVelocity_Bar.Value = CInt(temp * 50 * 5280 / 3600)
+			MinVelocity_Bar.Value = Math.Max(MinVelocity_Bar.Minimum, CInt(temp * 50 * 5280 / 3600))
 			Minimum_MPH.Text = FormatNumber(temp, 1) & " miles/hour"
 			
 			Free_Stream(Num_Alpha, 0) = temp * 5280 / 3600
