@@ -368,7 +368,8 @@ ErrorHandler:
 
         ' Despite its name, this brush is white; it clears the preview before drawing.
         Dim Dark_Brush As New System.Drawing.SolidBrush(Color.White)
-        Dim buffer As BufferedGraphics = BufferedGraphicsManager.Current.Allocate(Form1.Big_Picture.CreateGraphics, Form1.Big_Picture.DisplayRectangle)
+        Dim targetGraphics As Graphics = Form1.Big_Picture.CreateGraphics
+        Dim buffer As BufferedGraphics = BufferedGraphicsManager.Current.Allocate(targetGraphics, Form1.Big_Picture.DisplayRectangle)
         buffer.Graphics.FillRectangle(Dark_Brush, New Rectangle(0, 0, Form1.Big_Picture.Width, Form1.Big_Picture.Height))
 
         Scale_Factor = CInt(0.95 * Form1.Big_Picture.Width) ' scale factor for screen size
@@ -382,7 +383,9 @@ ErrorHandler:
             CoordinateDraw(Add_New_X(I), Add_New_Y(I), 255, 0, 0, buffer)
         Next
 
-        buffer.Render(Form1.Big_Picture.CreateGraphics)
+        Using renderGraphics As Graphics = Form1.Big_Picture.CreateGraphics
+            buffer.Render(renderGraphics)
+        End Using
 
         Dim bm As System.Drawing.Bitmap
         ' The clipboard copy is 10 pixels narrower and shorter than the picture box, so the right
@@ -398,7 +401,9 @@ ErrorHandler:
         End Using ' Disposes g
 
 
+        bm.Dispose()
         buffer.Dispose()
+        targetGraphics.Dispose()
         Dark_Brush.Dispose()
 
     End Sub
