@@ -36,7 +36,10 @@ ERROR_RTN:
 		'*** Alpha_Base for symmetric airfoils
 		Call Velocity_Profile() ' Conduncts calcutions for Mach Local to generate CL and CD properties
 		Call Generate_Airfoil() '******* Generates a Geometric Airfoil to Optimize *************
-		If ErrorFlag Then Exit Sub
+		If ErrorFlag Then
+			UnloadWait()
+			Exit Sub
+		End If
 
 		If Symmetric_Create_Option = False Then
 			Dim i As Integer
@@ -51,6 +54,7 @@ ERROR_RTN:
 			' This is a single correction that moves the zero-lift angle by the leading-edge
 			' height over chord. Create_Button_Click repeats the same step until it settles.
 			Alpha_Zero(Airfoil) = Alpha_Zero(Airfoil) - Air_Foil_Data_Y(i, Airfoil) / Chord(Airfoil) '  Updates Zero Lift AoA
+			UnloadWait()
 		Else
 			Symmetric_Generation = True '  Denotes that the Airfoil is to be generated symmetrically
 			UnloadWait()
@@ -58,6 +62,7 @@ ERROR_RTN:
 		Exit Sub
 
 ERROR_RTN: 
+		UnloadWait()
 		MsgBox("Error number " & Str(Err.Number) & " has occured in the frmCreate.Create_Airfoil subroutine." & vbCrLf & "Please report all errors to errors@wingdesign.example")
 	End Sub
 	'************************************************************************************
@@ -118,6 +123,7 @@ ERROR_RTN:
 		Save_Parameters()
 		Exit Sub
 ERROR_RTN: 
+		UnloadWait()
 		MsgBox("Error number " & Str(Err.Number) & " has occured in the frmCreate.Create_Button_Click subroutine." & vbCrLf & "Please report all errors to errors@wingdesign.example")
 	End Sub
 
