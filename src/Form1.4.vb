@@ -291,6 +291,7 @@ ErrorHandler:
 		'so that I can evaluate errors
 
 		Dim I, J, K As Integer
+		Dim ErrorNumber As Integer = Err.Number
 
 		On Error GoTo ErrorHandler
 
@@ -299,7 +300,7 @@ ErrorHandler:
 		FileOpen(1, Current_Directory & "Errors.txt", OpenMode.Output)
 
 		PrintLine(1, "Error in subroutine " & ErrorLocation)
-		PrintLine(1, "Error number: " & Str(Err.Number))
+		PrintLine(1, "Error number: " & Str(ErrorNumber))
 		PrintLine(1)
 		PrintLine(1, "Num_Airfoil = " & Str(Num_Airfoil))
 		PrintLine(1, "Airfoil = " & Str(Airfoil))

@@ -39,9 +39,9 @@ Partial Friend Class frmCreate
 
         Me.Top = Form1.Top + 20
 
-        ' The position comes from Form1.Width, not Form1.Left. With Form1 800 wide and this form
+        ' The position is measured from Form1.Left. With Form1 at Left 0 and 800 wide and this form
         ' 300 wide, Left is 460.
-        Me.Left = Form1.Width - Me.Width - 40
+        Me.Left = Form1.Left + Form1.Width - Me.Width - 40
 
         ' The copy must be taken before the grid below zeroes the points, because Cancel_Click
         ' restores from it.
@@ -249,6 +249,7 @@ ErrorHandler:
 	
     Private Sub SaveAllCreationParametersOnError(ByRef ErrorLocation As String)
         Dim I As Integer
+        Dim ErrorNumber As Integer = Err.Number
 
         On Error GoTo NestedErrorHandler
 
@@ -257,7 +258,7 @@ ErrorHandler:
         ' NestedErrorHandler.
         FileOpen(1, Current_Directory & "CreationErrors.txt", OpenMode.Output)
         PrintLine(1, "Error in subroutine " & ErrorLocation)
-        PrintLine(1, "Error Number: " & Str(Err.Number))
+        PrintLine(1, "Error Number: " & Str(ErrorNumber))
         PrintLine(1)
         PrintLine(1, "Num_Airfoil = " & Str(Num_Airfoil))
         PrintLine(1, "Airfoil = " & Str(Airfoil))
