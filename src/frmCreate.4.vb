@@ -147,8 +147,6 @@ Errorhandler:
             Create_Airfoil()
         End If
 
-        Create_Airfoil()
-
         Velocity_Draw()
 
         Exit Sub
@@ -304,8 +302,8 @@ Errorhandler:
                                 End If
 
                                 Slope(7, Airfoil) = Slope(7, Airfoil) + (0.5 * Mid_Point)
-                                If Slope(7, Airfoil) > Slope(6, Airfoil) Or Slope(7, Airfoil) / Degree < -72.95 Then
-                                    If Slope(7, Airfoil) > Slope(6, Airfoil) Then
+                                If Slope(7, Airfoil) > Slope(8, Airfoil) Or Slope(7, Airfoil) / Degree < -72.95 Then
+                                    If Slope(7, Airfoil) > Slope(8, Airfoil) Then
                                         Slope(7, Airfoil) = Slope(7, Airfoil) - (0.49 * Mid_Point)
                                         ' The lower side keeps the mirror order Slope(7) <=
                                         ' Slope(8) <= ... <= Slope(12), with Slope(7) at or above

@@ -94,10 +94,10 @@ Partial Friend Class frmCreate
 					'UPGRADE_WARNING: Couldn't resolve default property of object Loop_Error. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 					Slope(7,Airfoil) = Slope(7,Airfoil) + 0.5*Loop_Error
 					
-					If Slope(7,Airfoil) > Slope(6,Airfoil) Or Slope(7,Airfoil)/Degree < - 72.95 Then
+					If Slope(7,Airfoil) > Slope(8,Airfoil) Or Slope(7,Airfoil)/Degree < - 72.95 Then
 						' Slope(7) moves with the opposite sign, and its limits mirror the upper
-						' ones: not above Slope(6) and not below -72.95*Degree.
-						If Slope(7,Airfoil) > Slope(6,Airfoil) Then
+						' ones: not above Slope(8) and not below -72.95*Degree.
+						If Slope(7,Airfoil) > Slope(8,Airfoil) Then
 							
 							'UPGRADE_WARNING: Couldn't resolve default property of object Loop_Error. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 							Slope(7,Airfoil) = Slope(7,Airfoil) - 0.49*Loop_Error
