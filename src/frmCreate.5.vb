@@ -371,24 +371,23 @@ ErrorHandler:
 		'UPGRADE_WARNING: Couldn't resolve default property of object Loop_Error. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 		Loop_Error = Loop_Error_1
 		Convergence_Loop = 13
-		' 13 is the default and wins ties. 14 replaces it when larger. 15 is compared only when 14
-		' did not replace 13, and only against 13's residual.
+		' 13 is the default and wins ties. 14 replaces it when larger. 15 then replaces whichever
+		' is held when its residual is larger still.
 		If Loop_Error_2 > Loop_Error Then
 			'UPGRADE_WARNING: Couldn't resolve default property of object Loop_Error. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 			'UPGRADE_WARNING: Couldn't resolve default property of object Loop_Error_2. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 			Loop_Error = Loop_Error_2
 			Convergence_Loop = 14
-		Else
+		End If
+		
+		If Loop_Error_3 > Loop_Error Then
 			
-			If Loop_Error_3 > Loop_Error Then
-				
-				'UPGRADE_WARNING: Couldn't resolve default property of object Loop_Error. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-				Loop_Error = Loop_Error_3
-				Convergence_Loop = 15
-				
-			End If
+			'UPGRADE_WARNING: Couldn't resolve default property of object Loop_Error. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
+			Loop_Error = Loop_Error_3
+			Convergence_Loop = 15
 			
 		End If
+		
 		
 		Exit Sub
 		
@@ -981,7 +980,7 @@ ErrorHandler:
 				dX_dTheta_Temp = (dX_dTheta_1 + dX_dTheta_2) / 2
 				dY_dTheta_Temp = (dY_dTheta_1 + dY_dTheta_2) / 2
 				
-				X_Lt = X_Lt + Theta_Step * (dX_dTheta_Temp - dX_dTheta_Average) * System.Math.Cos(Alpha_Zero(Airfoil)) - Theta_Step * dY_dTheta_Temp * System.Math.Sin(Alpha_Zero(Airfoil))
+				X_Lt = X_Lt + Theta_Step * (dX_dTheta_Temp - dX_dTheta_Average) * System.Math.Cos(Alpha_Zero(Airfoil)) + Theta_Step * dY_dTheta_Temp * System.Math.Sin(Alpha_Zero(Airfoil))
 				Y_Lt = Y_Lt + Theta_Step * (dY_dTheta_Temp - dY_dTheta_Average) * System.Math.Cos(Alpha_Zero(Airfoil)) - Theta_Step * dX_dTheta_Temp * System.Math.Sin(Alpha_Zero(Airfoil))
 				
 				dX_dTheta_1 = dX_dTheta_2
