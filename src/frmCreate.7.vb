@@ -31,7 +31,8 @@ Partial Class frmCreate
         ' can be rendered again into the clipboard bitmap.
         Dim cur As BufferedGraphicsContext = BufferedGraphicsManager.Current
 
-        Dim bg As BufferedGraphics = cur.Allocate(Form1.Big_Picture.CreateGraphics, _
+        Dim bgTarget As Graphics = Form1.Big_Picture.CreateGraphics
+        Dim bg As BufferedGraphics = cur.Allocate(bgTarget, _
                                Form1.Big_Picture.DisplayRectangle)
 
         Dim g As Graphics = bg.Graphics
@@ -562,6 +563,7 @@ Partial Class frmCreate
             End If
         Else
 
+            i = Foil_Data_Count(Airfoil)
             H1 = CInt((X_Data(i) - 0.5) * Scale_Factor + Center_X)
             H2 = CInt((-(V(i) * Math.Abs(Math.Cos((0.5 * Circle_Theta(i)) - A_O_A - Alpha_Zero(Airfoil)) / Math.Cos((0.5 * Circle_Theta(i)) - Alpha_Zero(Airfoil))) - 1) * Velocity_Scaler + V_Center_Y))
 
@@ -599,7 +601,7 @@ Partial Class frmCreate
             Call New_Airfoil_Draw(bg)
         End If
 
-        bg.Render(Form1.Big_Picture.CreateGraphics)
+        bg.Render(bgTarget)
 
         ' The bitmap is 10 pixels smaller each way, so the right and bottom 10-pixel strips of the
         ' frame are left out of the copy.
@@ -612,8 +614,10 @@ Partial Class frmCreate
             bg.Render(gr)
             My.Computer.Clipboard.SetImage(bmp)
         End Using
+        bmp.Dispose()
 
         bg.Dispose()
+        bgTarget.Dispose()
         Reg_Color.Dispose()
         pn.Dispose()
         Small_Color.Dispose()
@@ -627,6 +631,13 @@ Partial Class frmCreate
         Exit Sub
 
 PROC_ERR:
+        bg.Dispose()
+        bgTarget.Dispose()
+        Reg_Color.Dispose()
+        pn.Dispose()
+        Small_Color.Dispose()
+        Font.Dispose()
+        Draw_Format.Dispose()
         SaveAllCreationParametersOnError("Velocity_Draw")
 
     End Sub
