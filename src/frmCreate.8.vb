@@ -59,7 +59,7 @@ Partial Friend Class frmCreate
             'THE SIGN OF THIS RESULT SHOULD BE WATCHED
             NX = X_Data(DATA_POINTS_COUNT) - X_Data(DATA_POINTS_COUNT + 1)
             NY = Y_Data(DATA_POINTS_COUNT) - Y_Data(DATA_POINTS_COUNT + 1)
-            CROSS = (0.5 * (X_Data(DATA_POINTS_COUNT) + X_Data(DATA_POINTS_COUNT + 1)) - REFER_X) * NX - (0.5 * (Y_Data(DATA_POINTS_COUNT) + Y_Data(DATA_POINTS_COUNT + 1)) - REFER_Y) * NY
+            CROSS = (0.5 * (X_Data(DATA_POINTS_COUNT) + X_Data(DATA_POINTS_COUNT + 1)) - REFER_X) * NX + (0.5 * (Y_Data(DATA_POINTS_COUNT) + Y_Data(DATA_POINTS_COUNT + 1)) - REFER_Y) * NY
 
             INV_PITCH -= dV * CROSS
 
