@@ -37,7 +37,7 @@ Partial Friend Class frmCreate
 		Center_Y = 7 * Form1.Big_Picture.Height / 8
 		
 		' A first point at the origin is treated as no profile loaded, and nothing is drawn.
-		If Air_Foil_Data_X(1, Airfoil) = 0 And Air_Foil_Data_Y(1, Airfoil) = 0 Then Exit Sub
+		If Air_Foil_Data_X(1, Airfoil) = 0 And Air_Foil_Data_Y(1, Airfoil) = 0 Then pen1.Dispose() : SolidBrush1.Dispose() : Exit Sub
 		
 		i = 5
 		' Finds the point with the smallest X: the first point, from index 5 on, where X stops
@@ -386,7 +386,7 @@ Partial Friend Class frmCreate
 				drawingBuffer.Graphics.FillEllipse(SolidBrush1, New Rectangle(X1 - Circle_Screen_Small / 2, Y1 - Circle_Screen_Small / 2, Circle_Screen_Small, Circle_Screen_Small))
 				
 				pen1.Color = Color.FromArgb(255, 153, 153, 153)
-				Do While Not (j < 1)
+				Do While Not (j < 0)
 					X2 = Air_Foil_Data_X(k, Airfoil) / Chord(Airfoil) * Scale_Factor + Center_X
 					Y2 = -(Air_Foil_Data_Y(k, Airfoil) / Chord(Airfoil)) * Scale_Factor + Center_Y
 					drawingBuffer.Graphics.FillEllipse(SolidBrush1, New Rectangle(X2 - Circle_Screen_Small / 2, Y2 - Circle_Screen_Small / 2, Circle_Screen_Small, Circle_Screen_Small))
@@ -458,6 +458,8 @@ Partial Friend Class frmCreate
 ' Any runtime error, including an index past the data, ends drawing here. The creation parameters
 ' are then saved under this method's name.
 Check_Error: 
+		pen1.Dispose()
+		SolidBrush1.Dispose()
 		SaveAllCreationParametersOnError("New_Airfoil_Draw")
 		
 	End Sub
