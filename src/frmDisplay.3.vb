@@ -8,9 +8,9 @@ Partial Public Class frmDisplay
 
 	Public Sub mnuSaveImage_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuSaveImage.Click
 
-        Dim temp_image As New System.Drawing.Bitmap(Picture1.width, Picture1.Height)
+        Dim temp_image As System.Drawing.Bitmap = Nothing
 
-        ' Any failure ends the save silently.
+        ' Any failure ends the save with a message to the user.
         On Error GoTo ErrHandler
         Dim criteria As String
         criteria = ""
@@ -104,9 +104,12 @@ Partial Public Class frmDisplay
 
         End Select
 
+        If temp_image IsNot Nothing Then temp_image.Dispose()
         Exit Sub
 
 ErrHandler:
+        If temp_image IsNot Nothing Then temp_image.Dispose()
+        MsgBox("The image could not be saved: " & Err.Description, MsgBoxStyle.Exclamation)
 
     End Sub
 
