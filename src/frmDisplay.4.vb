@@ -15,8 +15,7 @@ Partial Public Class frmDisplay
         Dim strToPrint As String
         Dim fltX1, fltX2, fltY1, fltX3 As Double
         myFormat.Alignment = StringAlignment.Center
-        ' Any run-time error shows a message and leaves the sub, so the disposals at the end are
-        ' skipped on that path.
+        ' Any run-time error shows a message, disposes the drawing objects and leaves the sub.
         On Error GoTo myerrorhandler
 
         ' --- Graph Coeffcieints of Lift, Drag, and Pitching Moment versus Angle of Attack
@@ -306,6 +305,9 @@ Partial Public Class frmDisplay
 
 myerrorhandler:
         MsgBox("Error number " & Str(Err.Number) & " has occured in the GraphAlpha subroutine." & ControlChars.CrLf & "Please report all errors to support@softwarevendor.example")
+        brush.Dispose()
+        myFont.Dispose()
+        myFormat.Dispose()
         Exit Sub
 
     End Sub
