@@ -12,7 +12,7 @@ Partial Public Class frmDisplay
 
     ''' <summary>
     ''' Draws the v/V curves for every second angle of attack, then the grid, surface labels and
-    ''' title. Any error skips the remaining drawing and only shows a message box.
+    ''' title. Any error skips the remaining drawing, shows a message box and releases the drawing objects.
     ''' </summary>
     Public Sub GraphVelocity(ByRef drawingBuffer As Object)
         ' --- Plots Velocity v=u/U vs Airfoil graph
@@ -121,10 +121,10 @@ Partial Public Class frmDisplay
             ' from MSL. At MSL 0, T = 518.688 and the speed is about 1116 ft/s.
             If Form1.mnuReynoldsNumber.Checked Then
                 'UPGRADE_WARNING: Couldn't resolve default property of object Free_Stream(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6DBD2C17-114F-4C2B-B1A4-A8D3F3E4E704"'
-                Text = "Mach Number: " & FormatNumber(Free_Stream(0, Airfoil) / (2403.0835 * (59 - 0.00356616 * MSL + 459.688)) ^ 0.5, 3)
+                Text = Text & "Mach Number: " & FormatNumber(Free_Stream(0, Airfoil) / (2403.0835 * (59 - 0.00356616 * MSL + 459.688)) ^ 0.5, 3)
             Else
                 'UPGRADE_WARNING: Couldn't resolve default property of object Free_Stream(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6DBD2C17-114F-4C2B-B1A4-A8D3F3E4E704"'
-                Text = "Mach Number Range: " & FormatNumber(Free_Stream(0, Airfoil) / (2403.0835 * (59 - 0.00356616 * MSL + 459.688)) ^ 0.5, 3) & " to " & FormatNumber(Free_Stream(Num_Alpha, Airfoil) / (2403.0835 * (59 - 0.00356616 * MSL + 459.688)) ^ 0.5, 3)
+                Text = Text & "Mach Number Range: " & FormatNumber(Free_Stream(0, Airfoil) / (2403.0835 * (59 - 0.00356616 * MSL + 459.688)) ^ 0.5, 3) & " to " & FormatNumber(Free_Stream(Num_Alpha, Airfoil) / (2403.0835 * (59 - 0.00356616 * MSL + 459.688)) ^ 0.5, 3)
             End If
         End If
 
@@ -143,6 +143,10 @@ Partial Public Class frmDisplay
 ErrorHandler:
 
         MsgBox("Error number " & Str(Err.Number) & " has occured in the GraphVelocity subroutine." & vbNewLine & "Please report all errors to support@vendor.example")
+        graypen.Dispose()
+        Myfont.Dispose()
+        sf.Dispose()
+        sbrush.Dispose()
     End Sub
 
 #End Region
