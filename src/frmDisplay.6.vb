@@ -73,7 +73,7 @@ Partial Public Class frmDisplay
 		Dim minimumDragCoef As Double = Drag_Coef(0, 0)
 		Dim maximumDragCoef(3) As Double
 		For i = 0 To Num_Airfoil - 1
-			maximumDragCoef(i) = Drag_Coef(0, 0)
+			maximumDragCoef(i) = Drag_Coef(0, i)
 			For J = 1 To Num_Alpha - 1
 				If Drag_Coef(J, i) > maximumDragCoef(i) Then maximumDragCoef(i) = Drag_Coef(J, i)
 				If Drag_Coef(J, i) < minimumDragCoef Then minimumDragCoef = Drag_Coef(J, i)
@@ -237,6 +237,7 @@ Partial Public Class frmDisplay
 		SolidPen.Dispose() : BlackBrush.Dispose() : ScreenFont.Dispose() : sf.Dispose() : Exit Sub
 L0:     MsgBox("Error number " & Str(Err.Number) & " has occured in the GraphPolar subroutine." _
 		 & vbCrLf & "Please report all errors to support@wingsoft.example")
+		SolidPen.Dispose() : BlackBrush.Dispose() : ScreenFont.Dispose() : sf.Dispose()
 	End Sub
 #End Region
 End Class
