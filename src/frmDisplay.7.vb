@@ -135,6 +135,8 @@ Partial Public Class frmDisplay
 errHandler:
         MsgBox("Error number " & Str(Err.Number) & " has occured in the " & _
             "Plot_VS_Alpha subroutine." & vbNewLine & "Please report all errors to " & "support@software.example")
+        If Not PenColorObject Is Nothing Then PenColorObject.Dispose()
+        If Not BrushColorObject Is Nothing Then BrushColorObject.Dispose()
 
         Exit Sub
 
