@@ -65,6 +65,7 @@ Partial Friend Class Form1
 
 ErrorHandler:
 		MsgBox("Error number " & Str(Err.Number) & " has occured in the Plot_VS_Airfoil subroutine." & vbNewLine & "Please report all errors to support@vendor.example")
+		If MyPen1 IsNot Nothing Then MyPen1.Dispose()
 	End Sub
 
 	Public Sub Plot_Vertical_Grid_Line(ByRef e As PaintEventArgs, ByRef X1 As Double, ByRef Number As Double, ByRef Upper As Double, ByRef Lower As Double, ByRef RightSide As Double, ByRef LeftSide As Double, ByRef Red As Integer, ByRef Green As Integer, ByRef Blue As Integer)

@@ -82,6 +82,7 @@ Partial Public Class frmDisplay
 
 ErrHandler:
         MsgBox("Error number " & Str(Err.Number) & " has occured in the Plot_VS_Airfoil subroutine." & ControlChars.CrLf & "Please report all errors to support@wingtools.example")
+        If Pen1 IsNot Nothing Then Pen1.Dispose()
 
     End Sub
     Sub Plot_Vertical_Grid_Line(ByRef drawingBuffer As Object, ByRef X1 As Double, ByRef Number As Double, ByRef Upper As Double, ByRef Lower As Double, ByRef RightSide As Double, ByRef LeftSide As Double, ByRef Red As Integer, ByRef Green As Integer, ByRef Blue As Integer)
