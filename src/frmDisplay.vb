@@ -161,7 +161,8 @@ Partial Public Class frmDisplay
         Dim myContext As BufferedGraphicsContext
         Dim myBuffer As BufferedGraphics
         myContext = BufferedGraphicsManager.Current
-        myBuffer = myContext.Allocate(Picture1.CreateGraphics, Picture1.DisplayRectangle)
+        Dim targetGraphics As Graphics = Picture1.CreateGraphics
+        myBuffer = myContext.Allocate(targetGraphics, Picture1.DisplayRectangle)
         myBuffer.Graphics.FillRectangle(ARGB, New Rectangle(0, 0, Picture1.Width, Picture1.Height))
         If Form1.mnuGraphVsAlpha.Checked = True Then
             Call GraphAlpha(myBuffer)
@@ -170,18 +171,22 @@ Partial Public Class frmDisplay
         Else
             Call GraphPolar(myBuffer)
         End If
-        myBuffer.Render(Picture1.CreateGraphics)
+        Using renderGraphics As Graphics = Picture1.CreateGraphics
+            myBuffer.Render(renderGraphics)
+        End Using
 
         ' The bitmap is 10 px smaller each way, so the copy drops the right and bottom edges of
         ' the buffer.
         If mnuSaveImage.Checked = True Or mnuPrint.Checked = True Then
-            Dim myBitmap As New Bitmap(Picture1.Width - 10, Picture1.Height - 10)
-            Using myGraphics As Graphics = Graphics.FromImage(myBitmap)
-                myBuffer.Render(myGraphics)
-                My.Computer.Clipboard.SetImage(myBitmap)
+            Using myBitmap As New Bitmap(Picture1.Width - 10, Picture1.Height - 10)
+                Using myGraphics As Graphics = Graphics.FromImage(myBitmap)
+                    myBuffer.Render(myGraphics)
+                    My.Computer.Clipboard.SetImage(myBitmap)
+                End Using
             End Using
         End If
         myBuffer.Dispose()
+        targetGraphics.Dispose()
         ARGB.Dispose()
     End Sub
 
