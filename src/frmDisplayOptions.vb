@@ -195,9 +195,10 @@ ErrorHandler:
         Dim currentContext As BufferedGraphicsContext = BufferedGraphicsManager.Current
         ' The OK button wipes the chart: a white fill is drawn off-screen and then shown on
         ' Big_Picture.
-        offscreenBuffer = currentContext.Allocate(Form1.Big_Picture.CreateGraphics(), Form1.Big_Picture.DisplayRectangle)
+        Dim g_Target As System.Drawing.Graphics = Form1.Big_Picture.CreateGraphics()
+        offscreenBuffer = currentContext.Allocate(g_Target, Form1.Big_Picture.DisplayRectangle)
         offscreenBuffer.Graphics.FillRectangle(c_background, New Rectangle(0, 0, Form1.Big_Picture.Width, Form1.Big_Picture.Height))
-        offscreenBuffer.Render(Form1.Big_Picture.CreateGraphics())
+        offscreenBuffer.Render(g_Target)
         ' The copy is 10 pixels smaller each way, so Big_Picture must be at least 11 by 11.
         ' Otherwise the Bitmap constructor throws, and this handler has no error trap.
         bmpCopy = New Bitmap(Form1.Big_Picture.Width - 10, Form1.Big_Picture.Height - 10)
@@ -212,6 +213,7 @@ ErrorHandler:
             If Not g_Screen Is Nothing Then DirectCast(g_Screen, System.IDisposable).Dispose()
         End Try
         offscreenBuffer.Dispose()
+        g_Target.Dispose()
         c_background.Dispose()
         Form1.Big_Picture.Image = My.Computer.Clipboard.GetImage()
         Me.Close()
