@@ -387,6 +387,7 @@ Friend Class frmInput
 ' User refusals and runtime errors share the same cleanup: the file is closed, the preview is
 ' blanked and the grid is emptied.
 ErrHandler:
+        MsgBox("The data file could not be imported." & vbCrLf & Err.Description)
 StopReadXYZ:
         FileClose(1)
         ErrorFlag = False : Flag = False
@@ -460,7 +461,8 @@ CheckData_DataGridView_Control_Error:
         'Creates a graphics buffer
         Dim GraphicsBuffer As New SolidBrush(Color.White)
         currentContext = BufferedGraphicsManager.Current
-        displayBuffer = currentContext.Allocate(Form1.Big_Picture.CreateGraphics, Form1.Big_Picture.DisplayRectangle)
+        Dim TargetGraphics As Graphics = Form1.Big_Picture.CreateGraphics
+        displayBuffer = currentContext.Allocate(TargetGraphics, Form1.Big_Picture.DisplayRectangle)
         displayBuffer.Graphics.FillRectangle(GraphicsBuffer, New Rectangle(0, 0, Form1.Big_Picture.Width, Form1.Big_Picture.Height))
 
         Dim PenLine As New Pen(Color.FromArgb(255, 0, 0, 0), Airfoil_Screen_Width)
@@ -477,7 +479,7 @@ CheckData_DataGridView_Control_Error:
             If DataGridView1(0, Index - 1).Value Is "" Or DataGridView1(1, Index - 1).Value Is "" Then
                 Index = Index + 1
                 If Index = Foil_Data_Count(Airfoil) + 2 Then
-                    Exit Sub
+                    GoTo DrawTheAirfoil_DataGridView_Control_Exit
                 End If
             End If
             X2 = CInt((X_Data(Index) - 0.5) * Scale_Factor + Center_X)
@@ -486,7 +488,7 @@ CheckData_DataGridView_Control_Error:
             X1 = X2 : Y1 = Y2
             Index = Index + 1
         End While
-        displayBuffer.Render(Form1.Big_Picture.CreateGraphics)
+        displayBuffer.Render()
         'Save to clipboard
         Dim image As New Bitmap(Form1.Big_Picture.Width - 10, Form1.Big_Picture.Height - 10)
         My.Computer.Clipboard.Clear()
@@ -494,11 +496,15 @@ CheckData_DataGridView_Control_Error:
             displayBuffer.Render(g)
             My.Computer.Clipboard.SetImage(image)
         End Using
+        image.Dispose()
+DrawTheAirfoil_DataGridView_Control_Exit:
         displayBuffer.Dispose()
+        TargetGraphics.Dispose()
         GraphicsBuffer.Dispose()
         PenLine.Dispose()
         Exit Sub
 DrawTheAirfoil_DataGridView_Control_Error:
+        Resume DrawTheAirfoil_DataGridView_Control_Exit
     End Sub
     Private Sub AddLine_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles AddLine.Click
         On Error GoTo AddLine_Click_Error
@@ -510,7 +516,7 @@ DrawTheAirfoil_DataGridView_Control_Error:
 
         ' Grid rows are 0-based and points are 1-based, so row r holds point r + 1.
         CurrentRowIndex = DataGridView1.CurrentRow.Index + 1
-        If CurrentRowIndex = 1 Then Exit Sub 'Do not allow inserting a new coordinate before the leading edge
+        If CurrentRowIndex = 1 Then PenGridLine.Dispose() : ClientGraphic.Dispose() : Exit Sub 'Do not allow inserting a new coordinate before the leading edge
         DataGridView1.RowCount = DataGridView1.RowCount + 1
 
         ' Runs from the end downward so each point is moved before it is overwritten. With 5
@@ -554,8 +560,8 @@ AddLine_Click_Error:
         Dim Xs, Ys As Integer
 
         On Error GoTo DrawTheLocation_DataGridView_Control_Error
-        If I < 1 Or I > Foil_Data_Count(Airfoil) Then Exit Sub
-        If DataGridView1(0, I - 1).Value Is "" Or DataGridView1(1, I - 1).Value Is "" Then Exit Sub
+        If I < 1 Or I > Foil_Data_Count(Airfoil) Then BrushLine.Dispose() : ClientGraphic.Dispose() : Exit Sub
+        If DataGridView1(0, I - 1).Value Is "" Or DataGridView1(1, I - 1).Value Is "" Then BrushLine.Dispose() : ClientGraphic.Dispose() : Exit Sub
         Xs = CInt((X_Data(I) - 0.5) * Scale_Factor + Center_X)
         Ys = CInt(-Y_Data(I) * Scale_Factor + Center_Y)
         ' The top-left corner is offset by half the diameter so that the dot is centred on the
@@ -811,6 +817,7 @@ ErrorHandler:
                            "and you may receive a free upgrade.")
                     FileClose(1)
                     ClearAll_DataGridView_Control()
+                    ErrorFlag = True
                     Exit Sub
                 End If
             End While
@@ -820,7 +827,7 @@ ErrorHandler:
                 ' the line entities.
                 While Not ValueString = "ENDSEC" 'clear out the remainder of the line entity to avoid conflict with polyline entity
                     Call ReadCodeLine(CodeString, ValueString)
-                    If ErrorFlag Then
+                    If ErrorFlag Or EndFileError Then
                         MsgBox("It is not possible to process the file." & vbCrLf & _
                                 "There was no supported drawing entity AND" & vbCrLf & _
                                 "there was no valid End-Of-File marker." & vbCrLf & vbCrLf & _
@@ -858,6 +865,7 @@ ErrorHandler:
                                "and you may receive a free upgrade.")
                         FileClose(1)
                         ClearAll_DataGridView_Control()
+                        ErrorFlag = True
                         Exit Sub
                     End If
                 End While
@@ -868,7 +876,7 @@ ErrorHandler:
                     ' sampling step used later by ReadPolyLineEntity.
                     While Not ValueString = "SEQEND"
                         Call ReadCodeLine(CodeString, ValueString)
-                        If ErrorFlag Then
+                        If ErrorFlag Or EndFileError Then
                             MsgBox("It is not possible to process the file." & vbCrLf & _
                                     "It is in a format that is not compatible" & vbCrLf & _
                                     "with AeroFoil supported drawing entities." & vbCrLf & vbCrLf & _
@@ -915,12 +923,12 @@ ErrorHandler:
                 End If
             End While
             FileClose(1)
-            ' Reports the step Int(VertexCount / 250) + 1. 600 vertices give a step of 3.
+            ' Reports the step Int((VertexCount - 1) / 250) + 1. 600 vertices give a step of 3.
             If Not VertexCount <= 250 Then
                 MsgBox("The Polyline entity contains approximately" & vbCrLf & _
                 FormatNumber(VertexCount, 0) & " coordinate pairs." & vbCrLf & _
                 "AeroFoil is limited to a maximum of 250." & vbCrLf & vbCrLf & _
-                "Only 1 pair out of " & FormatNumber(Int(VertexCount / 250) + 1, 0) & " will be sampled.")
+                "Only 1 pair out of " & FormatNumber(Int((VertexCount - 1) / 250) + 1, 0) & " will be sampled.")
             End If
         End If
         Exit Sub
@@ -932,6 +940,7 @@ Preliminary_Read_ErrorHandler: 'Troubleshooting Purposes Only
                 "and you may receive a free upgrade.")
         FileClose(1)
         ClearAll_DataGridView_Control()
+        ErrorFlag = True
         Exit Sub
     End Sub
     ''' <summary>
@@ -1040,6 +1049,8 @@ Preliminary_Read_ErrorHandler: 'Troubleshooting Purposes Only
                         Else
                             Flag = False
                         End If
+                    Else
+                        ErrorFlag = False
                     End If
                 End If
             End While
@@ -1130,8 +1141,8 @@ ReadTilEntitySection_Error: 'Troubleshooting Purposes Only
         On Error GoTo ErrorHandlerInfiniteLoop_ReadPolyLineEntity
         Dim Dummy, N As Integer
         ' Dummy is the sampling step, the same one reported by Preliminary_Read. For 600 vertices
-        ' the step is Int(600 / 250) + 1 = 3, so every third vertex is kept and 200 points result.
-        Foil_Data_Count(Airfoil) = 0 : Dummy = Int(VertexCount / 250) + 1
+        ' the step is Int((600 - 1) / 250) + 1 = 3, so every third vertex is kept and 200 points result.
+        Foil_Data_Count(Airfoil) = 0 : Dummy = Int((VertexCount - 1) / 250) + 1
         While True 'Possibility of an infinite loop
             ' Group code "0" starts the next record. Everything up to it belongs to the current
             ' one.

@@ -118,7 +118,8 @@ Public Class FileTests
 			String.Concat(Lines(P, "0" & vbLf & "VERTEX" & vbLf & "8" & vbLf & "0" & vbLf & "10" & vbLf & "{0:F5}" & vbLf & "20" & vbLf & "{1:F5}" & vbLf)) & Pair(0, "SEQEND") & Tail
 		Dim Segments = String.Concat(Enumerable.Range(0, 60).Select(Function(I) Pair(0, "LINE") & Pair(100, "AcDbEntity") & Pair(100, "AcDbLine") &
 			String.Concat(Lines({P(I)}, "10" & vbLf & "{0:F5}" & vbLf & "20" & vbLf & "{1:F5}" & vbLf)) & String.Concat(Lines({P(I + 1)}, "11" & vbLf & "{0:F5}" & vbLf & "21" & vbLf & "{1:F5}" & vbLf))))
-		For Each Shape In {Poly, Head & Segments & Tail, Head & Pair(0, "CIRCLE") & Pair(40, "1.0") & Tail}
+		' The last shape's line entities run to the end of the file with no end-of-section marker.
+		For Each Shape In {Poly, Head & Segments & Tail, Head & Pair(0, "CIRCLE") & Pair(40, "1.0") & Tail, Head & Segments}
 			File.WriteAllText("section.dxf", Shape)
 			Foil_Data_Count(Airfoil) = 0
 			Driver.Messages.Clear()
@@ -128,6 +129,9 @@ Public Class FileTests
 			End Sub)
 			If Shape.Contains("CIRCLE") Then
 				Assert.Contains(Driver.Messages, Function(M) M.Contains("no supported drawing entity was found"))
+				Assert.Equal(0, Foil_Data_Count(Airfoil))
+			ElseIf Not Shape.EndsWith(Tail) Then
+				Assert.Contains(Driver.Messages, Function(M) M.StartsWith("It is not possible to process the file."))
 				Assert.Equal(0, Foil_Data_Count(Airfoil))
 			Else
 				Assert.Contains("Is this the correct airfoil?", Driver.Messages)
