@@ -82,13 +82,15 @@ Errorhandler:
         Dim White_Color As System.Drawing.SolidBrush
 		Dim Buffer_Current As BufferedGraphicsContext
 		Dim Buffer_Grafix As BufferedGraphics
+		Dim Target_Grafix As Graphics
 		
 		White_Color = New System.Drawing.SolidBrush(Color.White)
         Line_Pen = New System.Drawing.Pen(Color.FromArgb(&HFFs, 0, 0, 0), Airfoil_Screen_Width)
 		Buffer_Current = BufferedGraphicsManager.Current
 		' Drawing goes to an off-screen buffer so the same image can be shown and then rendered
 		' into the clipboard bitmap.
-		Buffer_Grafix = Buffer_Current.Allocate(Form1.Big_Picture.CreateGraphics, Form1.Big_Picture.DisplayRectangle)
+		Target_Grafix = Form1.Big_Picture.CreateGraphics
+		Buffer_Grafix = Buffer_Current.Allocate(Target_Grafix, Form1.Big_Picture.DisplayRectangle)
         Buffer_Grafix.Graphics.FillRectangle(White_Color, New Rectangle(0, 0, Form1.Big_Picture.Width, Form1.Big_Picture.Height))
 		
 		On Error GoTo Errorhandler
@@ -266,7 +268,7 @@ Errorhandler:
             Screen_Old_Y = Screen_New_Y
         Next
 		
-        Buffer_Grafix.Render(Form1.Big_Picture.CreateGraphics)
+        Buffer_Grafix.Render(Target_Grafix)
         ' The bitmap is 10 pixels smaller each way, so the right and bottom edges of the plot are
         ' cut from the copy.
         BMem = New Bitmap(Form1.Big_Picture.Width - 10, Form1.Big_Picture.Height - 10)
@@ -276,6 +278,8 @@ Errorhandler:
             My.Computer.Clipboard.SetImage(BMem)
 		End Using
 		Buffer_Grafix.Dispose()
+		Target_Grafix.Dispose()
+		BMem.Dispose()
         White_Color.Dispose()
         Line_Pen.Dispose()
 
