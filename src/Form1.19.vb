@@ -342,14 +342,14 @@ ErrorHandler:
         Bmp = New Bitmap(Big_Picture.Width - 10, Big_Picture.Height - 10)
         ' A new Bitmap has no resolution under Mono (0 dpi); the framework gives the screen's 96.
         Bmp.SetResolution(96, 96)
-        PageArea = e.PageBounds
+        PageArea = e.MarginBounds
         PrintResolutionX = Bmp.HorizontalResolution
         PrintResolutionY = Bmp.VerticalResolution
         PrintSize = 0.95 * PageArea.Width / Bmp.Width
         ' Both sides scale by the same PrintSize, so the aspect ratio stays. The width works out
-        ' to 0.95 × page width ÷ DPI, read in inches once PageUnit is Inch. For example, an
-        ' 800-pixel bitmap at 96 dpi on a page 1100 wide gives PrintSize ≈ 1.31 and about 10.9
-        ' inches across.
+        ' to 0.95 × width within the margins ÷ DPI, read in inches once PageUnit is Inch. For
+        ' example, an 800-pixel bitmap at 96 dpi within margins 900 wide gives PrintSize ≈ 1.07
+        ' and about 8.9 inches across.
         DestinationSize = New SizeF(PrintSize * Bmp.Width / PrintResolutionX, PrintSize * Bmp.Height / PrintResolutionY)
         e.Graphics.InterpolationMode = InterpolationMode.HighQualityBicubic
         e.Graphics.PageUnit = GraphicsUnit.Inch
@@ -363,7 +363,7 @@ ErrorHandler:
         mnuPrint.Checked = False
         OutputBmp = My.Computer.Clipboard.GetImage()
         My.Computer.Clipboard.Clear()
-        e.Graphics.DrawImage(OutputBmp, PageArea.Left, PageArea.Top, DestinationSize.Width, DestinationSize.Height)
+        e.Graphics.DrawImage(OutputBmp, PageArea.Left / 100.0F, PageArea.Top / 100.0F, DestinationSize.Width, DestinationSize.Height)
         e.HasMorePages = False
     End Sub
 

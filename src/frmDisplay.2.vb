@@ -494,13 +494,13 @@ L0:
 		Dim BMP As Bitmap = New Bitmap(Picture1.Width - 10, Picture1.Height - 10)
 		BMP.SetResolution(96, 96)
 		
-		Dim rect As Rectangle = e.PageBounds
+		Dim rect As Rectangle = e.MarginBounds
 		Dim HorizontalDPI, VerticalDPI As Single
 		HorizontalDPI = BMP.HorizontalResolution
 		VerticalDPI = BMP.VerticalResolution
-		' rf scales the bitmap to 95% of the page width. Using the same rf for both sides keeps
-		' the aspect ratio. Since PageUnit is Inch, bm is in inches: a page 850 hundredths wide
-		' and 96 DPI give 0.95 * 850 / 96 ≈ 8.41 inches wide.
+		' rf scales the bitmap to 95% of the width within the margins. Using the same rf for both
+		' sides keeps the aspect ratio. Since PageUnit is Inch, bm is in inches: margins 650
+		' hundredths apart and 96 DPI give 0.95 * 650 / 96 ≈ 6.43 inches wide.
 		Dim rf As Double = 0.95 * rect.Width / BMP.Width
 		Dim bm As SizeF = New SizeF(rf * BMP.Width / HorizontalDPI, _
 									rf * BMP.Height / VerticalDPI)
@@ -519,8 +519,8 @@ L0:
 		' The clipboard is emptied again, so anything the user had copied is lost by printing.
 		My.Computer.Clipboard.Clear()
 		e.Graphics.DrawImage(BMP, _
-							 rect.Left, _
-							 rect.Top, _
+							 rect.Left / 100.0F, _
+							 rect.Top / 100.0F, _
 							 bm.Width, _
 							 bm.Height)
 		' The graph is always printed on a single page.

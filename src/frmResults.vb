@@ -1,10 +1,12 @@
 Friend Class frmResults
 	Inherits System.Windows.Forms.Form
 	
+	Private PrintText As String = ""
+	
 	
 	''' <summary>
-	''' Prints the clipboard text, not Text1, on one page only, because HasMorePages is always
-	''' False.
+	''' Prints the text of Text1 within the page margins, continuing onto further pages
+	''' until all of it has been printed.
 	''' </summary>
 	Private Sub PrintDocument_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
 		
@@ -15,8 +17,15 @@ Friend Class frmResults
 		
 		PrintBox = New Rectangle(frmDisplay.Picture1.Left, 0.5 * printFont.GetHeight, frmDisplay.Picture1.Width, printFont.GetHeight)
 
-		e.Graphics.DrawString((My.Computer.Clipboard.GetText), printFont, solidBrush, e.PageBounds)
-		e.HasMorePages = False
+		Dim fmt As New System.Drawing.StringFormat(System.Drawing.StringFormatFlags.LineLimit)
+		Dim charsFitted, linesFilled As Integer
+		e.Graphics.MeasureString(PrintText, printFont, e.MarginBounds.Size, fmt, charsFitted, linesFilled)
+		e.Graphics.DrawString(PrintText, printFont, solidBrush, e.MarginBounds, fmt)
+		PrintText = PrintText.Substring(charsFitted)
+		e.HasMorePages = PrintText.Length > 0
+		fmt.Dispose()
+		printFont.Dispose()
+		solidBrush.Dispose()
 		Exit Sub
 
 	End Sub
@@ -39,6 +48,7 @@ Friend Class frmResults
 			' Nothing prints unless the dialog returns OK.
 			Dim result As DialogResult = PrintDialog1.ShowDialog()
 			If result = Windows.Forms.DialogResult.OK Then
+				PrintText = Text1.Text
 				pd.Print()
 			End If
 			
