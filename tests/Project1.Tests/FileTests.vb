@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 
-''' <summary>The File jobs (issue 4) on small files written here: a NACA 0012 of 61 points in each format.</summary>
+''' <summary>The File jobs on small files written here: a NACA 0012 of 61 points in each format.</summary>
 <Collection("Program")>
 Public Class FileTests
 	Implements IDisposable

@@ -3,7 +3,7 @@ Option Explicit On
 
 Imports System.Text.RegularExpressions
 
-''' <summary>File > Save, File > Print and the graph window's Print (issues 15, 19), in a copy that the licence check has let save and print.</summary>
+''' <summary>File > Save, File > Print and the graph window's Print, in a copy that the licence check has let save and print.</summary>
 <Collection("Program")>
 Public Class SaveAndPrintTests
 
