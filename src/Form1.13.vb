@@ -180,6 +180,7 @@ Partial Class Form1
         End If
 
         ' ***********************  Close and destroy all Pens and Brushes *****************''
+Release_Drawing_Objects:
         C.Dispose()
         P.Dispose()
         V.Dispose()
@@ -192,16 +193,7 @@ Partial Class Form1
         Exit Sub
 L0:     MsgBox("Error number " & Str(Err.Number) & " has occured in the pressure_Draw2 subroutine." & vbNewLine &
         "Please report all errors to support@wingtools.example")
-        C.Dispose()
-        P.Dispose()
-        V.Dispose()
-        GraphBrush.Dispose()
-        Red.Dispose()
-        Blue.Dispose()
-        Black.Dispose()
-        F.Dispose()
-        S.Dispose()
-        Exit Sub                'retun to graphics does not draw
+        Resume Release_Drawing_Objects
 
     End Sub
 End Class
