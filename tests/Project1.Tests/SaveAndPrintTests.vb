@@ -78,13 +78,16 @@ Public Class SaveAndPrintTests
 		Assert.Matches("Lift Coefficient: +" & String.Join(" +", Enumerable.Range(0, Num_Alpha + 1).Select(Function(I) Regex.Escape(FormatNumber(Lift_Coef(I, 0), 3)))) & " ", Surface)
 		Assert.Equal(N, Regex.Matches(Surface, "(?m)^[01]\.\d{4} +-?0\.\d{4} ").Count)
 
-		' Saved twice, the picture that is shown is written each time.
+		' Saved twice, the picture that is shown is written each time. Each is taken away once read:
+		' Mono's file dialog makes thumbnails of the pictures in its folder on a thread of its own,
+		' and closing it while that thread waits on the window can hang or break the next save.
 		For Each Name In {"one.jpg", "two.jpg"}
 			SaveThrough("mnuSaveImage", Name)
 			Using Picture As New Bitmap(Name)
 				Assert.Equal(Driver.Read(Function() Driver.MainForm.Big_Picture.Width - 10), Picture.Width)
 				Assert.True(Drawn(Picture) > 500)
 			End Using
+			File.Delete(Name)
 		Next
 
 		' The mixed file, opened back, gives the points that were saved.
