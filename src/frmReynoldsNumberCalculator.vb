@@ -15,7 +15,7 @@ Friend Class frmReynoldsNumberCalculator
 	''' </summary>
 	Dim Air_Foil_Data_X_Save(250, 2) As Double
 	Dim Air_Foil_Data_Y_Save(250, 2) As Double
-	Dim MSL_Save As Double
+	Dim MSL_Save, Rho_Save, Viscosity_Save As Double
 	Dim Mach_Save As Double
 	Dim Chord_Save(2) As Double
 	''' <summary>
@@ -53,7 +53,7 @@ Friend Class frmReynoldsNumberCalculator
 		'                           Save current values of the free stream, Reynolds Number, chord, Mach number and 
 		'                           altitude in case the cancel key is pressed.
 
-		MSL_Save = MSL
+		MSL_Save = MSL : Rho_Save = Rho : Viscosity_Save = Viscosity
 		Mach_Save = Mach
 		For Index = 0 To Num_Airfoil - 1
 			Chord_Save(Index) = Chord(Index)
@@ -852,7 +852,7 @@ ErrorUpdateCalcsE:
 		
 		Recalculation_Flag = False
 		BlankDisplay()
-		MSL = MSL_Save
+		MSL = MSL_Save : Rho = Rho_Save : Viscosity = Viscosity_Save
 		Mach = Mach_Save
 		For Index = 0 To Num_Airfoil - 1
 			Chord(Index) = Chord_Save(Index)

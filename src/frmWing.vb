@@ -25,7 +25,7 @@ Friend Class frmWing
     'These "SAVE" variables are used to store the original values for the main program. We need to change them
     'in this routine. If a Cancel is invoked, these are used to restore the original values.
     Dim Num_Airfoil_Save As Integer
-    Dim MSL_Save As Double
+    Dim MSL_Save, Rho_Save, Viscosity_Save As Double
     Dim WingSpan_Save As Double
     Dim GrossWeight_Save As Double
     Dim MaxSpeed_Save As Double
@@ -60,7 +60,7 @@ Friend Class frmWing
         On Error GoTo Error_Handler
         InitialRecalculation_Flag = Recalculation_Flag
         Num_Airfoil_Save = Num_Airfoil
-        MSL_Save = MSL
+        MSL_Save = MSL : Rho_Save = Rho : Viscosity_Save = Viscosity
         WingSpan_Save = WingSpan
         GrossWeight_Save = GrossWeight
         MaxSpeed_Save = MaxSpeed
@@ -530,7 +530,8 @@ Error_Handler:
         'Note: The BufferedGraphicsManager class manages graphics buffers for the application domain. 
         'Allocate a graphics buffer the size of the picture
         'using the format of the graphics object.
-        Buffer = BufferContext.Allocate(Form1.Big_Picture.CreateGraphics, Form1.Big_Picture.DisplayRectangle)
+        Dim PictureGraphics As Graphics = Form1.Big_Picture.CreateGraphics
+        Buffer = BufferContext.Allocate(PictureGraphics, Form1.Big_Picture.DisplayRectangle)
         'So clear the buffer
         Buffer.Graphics.FillRectangle(TempBrush, New System.Drawing.Rectangle(0, 0, Form1.Big_Picture.Width, Form1.Big_Picture.Height))
         Pen1 = New Pen(Color.FromArgb(255, 0, 0, 0), Airfoil_Screen_Width)
@@ -584,7 +585,7 @@ Error_Handler:
             Next
         Next
 
-        Buffer.Render(Form1.Big_Picture.CreateGraphics)
+        Buffer.Render(PictureGraphics)
         ' The bitmap is 10 px narrower and shorter, so the copy loses the right and bottom edges
         ' of the picture.
         Dim bmpScreenCapture As New Bitmap(Form1.Big_Picture.Width - 10, Form1.Big_Picture.Height - 10)
@@ -597,6 +598,8 @@ Error_Handler:
         End Using
         Pen1.Dispose()
         Buffer.Dispose()
+        PictureGraphics.Dispose()
+        bmpScreenCapture.Dispose()
         TempBrush.Dispose()
 Error_Handler:
 
@@ -959,7 +962,7 @@ Error_Handler:
         Recalculation_Flag = False
         Call BlankDisplay()
         Num_Airfoil = Num_Airfoil_Save
-        MSL = MSL_Save
+        MSL = MSL_Save : Rho = Rho_Save : Viscosity = Viscosity_Save
         WingSpan = WingSpan_Save
         GrossWeight = GrossWeight_Save
         MaxSpeed = MaxSpeed_Save

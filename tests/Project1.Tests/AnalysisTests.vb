@@ -87,11 +87,14 @@ Public Class AnalysisTests
 			Driver.Type("abc")
 			Driver.Click(R.Reynold)
 			Text = R.Reynold.Text
+			' A new altitude, then Cancel: the air the analysis uses is the one from before.
+			Driver.Scroll(R.Altitude_Bar, 10000)
 			R.Cancel.PerformClick()
 		End Sub)
 		Assert.Contains("Please enter a number.", Driver.Messages)
 		Assert.Equal("3,000,000", Text)
 		Assert.Equal(3000000.0, Driver.Read(Function() Reynolds(0, 0)))
+		Assert.Equal({0, 0.0023769, 0.000000375}, Driver.Read(Function() New Double() {MSL, Rho, Viscosity}))
 	End Sub
 
 	<Fact>
@@ -135,6 +138,13 @@ Public Class AnalysisTests
 	<Fact>
 	Public Sub WingSimulationFliesItsWeightAtTheStallRow()
 		StartWithNaca0012()
+		' A new altitude, then Cancel: the air the analysis uses is the one from before.
+		Driver.OnFormLater("frmWing", Sub(F)
+			Driver.Scroll(CType(F, frmWing).Altitude_Bar, 22000)
+			CType(F, frmWing).Cancel.PerformClick()
+		End Sub)
+		Driver.Run(Sub() Driver.MainForm.mnuWing.PerformClick())
+		Assert.Equal({0, 0.0023769, 0.000000375}, Driver.Read(Function() New Double() {MSL, Rho, Viscosity}))
 		Dim Label As String = ""
 		Driver.OnFormLater("frmWing", Sub(F)
 			Dim W = CType(F, frmWing)
