@@ -73,6 +73,7 @@ Create_Airfoil_Error:
 	Public Sub mnuFileOpen_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuFileOpen.Click
 		Dim T As String
 		Dim I, J As Integer
+		Dim Header_Before As String = Header(Airfoil)
 
 		On Error GoTo Open_file_error
 		CommonDialog1Open.ShowReadOnly = False
@@ -188,7 +189,10 @@ Create_Airfoil_Error:
 
         Exit Sub
 open_file_error: 
+		MsgBox("The file " & Data_File(Airfoil) & " could not be read." & vbCrLf & Err.Description & vbCrLf & "The last good design is restored.")
 		FileClose(1)
+		Airfoil_Name.Text = Header_Before
+		Restore_Parameters()
     End Sub
 	
 	Public Sub mnuFileSave_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuFileSave.Click

@@ -10,7 +10,7 @@ Friend Class frmNACAGenerate4
     Inherits System.Windows.Forms.Form
 
     Dim Foil_Data_Count_Save As Integer
-    Dim Header_Save As String
+    Dim Header_Save, Data_File_Save As String
     ''' <summary>
     ''' These hold indices up to 250, so the copy in Load assumes Foil_Data_Count(Airfoil) is at
     ''' most 250.
@@ -31,7 +31,7 @@ Friend Class frmNACAGenerate4
 
         ' This must run before Calculate, which overwrites Header, Foil_Data_Count and the point
         ' arrays of this slot.
-        Header_Save = Header(Airfoil)
+        Header_Save = Header(Airfoil) : Data_File_Save = Data_File(Airfoil)
         Foil_Data_Count_Save = Foil_Data_Count(Airfoil)
 
         For i = 1 To Foil_Data_Count(Airfoil)
@@ -621,7 +621,7 @@ MaxMeanPosition_Click_Error:
         Recalculation_Flag = False
         Call BlankDisplay()
         ' This puts back what Load saved, so the slot is as it was before the form opened.
-        Header(Airfoil) = Header_Save
+        Header(Airfoil) = Header_Save : Data_File(Airfoil) = Data_File_Save
         Foil_Data_Count(Airfoil) = Foil_Data_Count_Save
         For i = 1 To Foil_Data_Count(Airfoil)
             Air_Foil_Data_X(i, Airfoil) = Air_Foil_Data_X_Save(i)

@@ -125,7 +125,7 @@ MeanLine3_Click_Error:
 		
 		Recalculation_Flag = False
 		BlankDisplay()
-		Header(Airfoil) = Header_Save
+		Header(Airfoil) = Header_Save : Data_File(Airfoil) = Data_File_Save
 		' The count is restored before the loop, so the loop copies exactly the saved points.
 		Foil_Data_Count(Airfoil) = Foil_Data_Count_Save
 		For J As Integer = 1 To Foil_Data_Count(Airfoil)

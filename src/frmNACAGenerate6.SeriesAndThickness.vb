@@ -19,7 +19,7 @@ Partial Friend Class frmNACAGenerate6
 		
 		' Copies the current header and coordinates into the _Save variables before Calculate
 		' overwrites them.
-		Header_Save = Header(Airfoil)
+		Header_Save = Header(Airfoil) : Data_File_Save = Data_File(Airfoil)
 		
 		Foil_Data_Count_Save = Foil_Data_Count(Airfoil)
 		Dim n As Integer

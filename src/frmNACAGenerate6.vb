@@ -61,10 +61,10 @@ Partial Friend Class frmNACAGenerate6
 
 	''' <summary>
 	''' These are private per-instance fields, so each open copy of the dialog keeps its own saved
-	''' count, header and points.
+	''' count, header, file name and points.
 	''' </summary>
 	Dim Foil_Data_Count_Save As Integer
-	Dim Header_Save As String
+	Dim Header_Save, Data_File_Save As String
 	''' <summary>
 	''' VB array bounds are upper indexes, so each saved array holds 251 values (0 to 250), and any
 	''' point index above 250 is out of range.

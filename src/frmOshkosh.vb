@@ -7,7 +7,7 @@ Partial Friend Class frmOshkosh
 	''' so a profile with more points fails in the load loop and lands in the error handler.
 	''' </summary>
 	Dim Foil_Data_Count_Save As Integer
-	Dim Header_Save As String
+	Dim Header_Save, Data_File_Save As String
 	Dim Air_Foil_Data_X_Save(250) As Double
 	Dim Air_Foil_Data_Y_Save(250) As Double
 	
@@ -25,7 +25,7 @@ Partial Friend Class frmOshkosh
 		Dim i As Integer
 		
 		' The snapshot must be taken before Calculate overwrites the shared profile arrays.
-		Header_Save = Header(Airfoil)
+		Header_Save = Header(Airfoil) : Data_File_Save = Data_File(Airfoil)
 		Foil_Data_Count_Save = Foil_Data_Count(Airfoil)
 		For i = 1 To Foil_Data_Count(Airfoil)
 			Air_Foil_Data_X_Save(i) = Air_Foil_Data_X(i, Airfoil)
@@ -383,8 +383,8 @@ Errorhandler:
 	Private Sub Cancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Cancel.Click
         Recalculation_Flag = False
 		BlankDisplay()
-		' Only the header, the count and the coordinates are restored from the load snapshot.
-		Header(Airfoil) = Header_Save
+		' Only the header, the file name, the count and the coordinates are restored from the load snapshot.
+		Header(Airfoil) = Header_Save : Data_File(Airfoil) = Data_File_Save
 		Foil_Data_Count(Airfoil) = Foil_Data_Count_Save
         Dim I As Integer
 		For I = 1 To Foil_Data_Count(Airfoil)

@@ -113,6 +113,7 @@ Public Class CreateTests
 		Driver.Run(Sub() Driver.MainForm.mnuNACAGenerate4.PerformClick())
 		Assert.Equal({"NACA 2406", "NACA 23006"}, Seen.Skip(2).ToArray())
 		Assert.Equal("NACA 2412", Driver.Read(Function() Header(Airfoil)))
+		Assert.Equal("NACA 2412.dat", Driver.Read(Function() Data_File(Airfoil)))
 		Assert.Equal(51, Driver.Read(Function() Foil_Data_Count(Airfoil)))
 	End Sub
 
@@ -169,6 +170,15 @@ Public Class CreateTests
 		Assert.Equal("Oshkosh (Xc=-0.0650)(Yc=0.0500)(Xt=1.0540)(Yt=0.0000)(D=0.260)", Driver.Read(Function() Header(Airfoil)))
 		Assert.True(Asymmetry(Points()) > 0.01)
 		Assert.True(Driver.Read(Function() Zero_Lift(Airfoil)) < -1)
+
+		' Cancel leaves the section, its name and its file name as they were.
+		Dim Before = Driver.Read(Function() Header(Airfoil) & "|" & Data_File(Airfoil))
+		Driver.OnForm("frmOshkosh", Sub(F)
+			Driver.Scroll(CType(F, frmOshkosh).Yc_Bar, 300)
+			CType(F, frmOshkosh).Cancel.PerformClick()
+		End Sub)
+		Driver.Run(Sub() Driver.MainForm.mnuOshkoshGenerate.PerformClick())
+		Assert.Equal(Before, Driver.Read(Function() Header(Airfoil) & "|" & Data_File(Airfoil)))
 	End Sub
 
 	<Fact>
@@ -237,6 +247,10 @@ Public Class CreateTests
 		Dim SavedTo As String = ""
 		AnswerFileDialog(Path.Combine(Driver.Folder, "Mine.apm"))
 		AnswerFileDialog(Path.Combine(Driver.Folder, "Mine.apm"))
+		' A file that ends after two values: a message, and the last good design comes back.
+		File.WriteAllLines(Path.Combine(Driver.Folder, "Short.apm"), {"Short", "0.5", "0.3"})
+		AnswerFileDialog(Path.Combine(Driver.Folder, "Short.apm"))
+		Dim AfterShort As String = ""
 		Driver.OnForm("frmCreate", Sub(F)
 			Dim D = CType(F, frmCreate)
 			D.mnuAirfoilDefault2.PerformClick()
@@ -250,14 +264,23 @@ Public Class CreateTests
 			Changed = State()
 			D.mnuFileOpen.PerformClick()
 			Opened = State()
+			D.mnuFileOpen.PerformClick()
+			AfterShort = State() & " " & D.Airfoil_Name.Text
 			D.Cancel.PerformClick()
 		End Sub)
 		Driver.Run(Sub() Driver.MainForm.mnuCreate.PerformClick())
+		' Under Mono a form left to the finalizer can throw as the test process ends: the dialog,
+		' which owns the message box and the file dialog's window, is disposed on the UI thread.
+		Driver.Run(Sub() Global.Project1.My.MyProject.Forms.frmCreate.Dispose())
 		Assert.False(SaveEnabled)
 		Assert.True(File.Exists(Path.Combine(Driver.Folder, "Mine.apm")))
 		Assert.Equal(Driver.Folder & "/", SavedTo)
 		Assert.NotEqual(Saved, Changed)
 		Assert.Equal(Saved, Opened)
+		Assert.Contains(Driver.Messages, Function(M) M.StartsWith("The file " & Path.Combine(Driver.Folder, "Short.apm") & " could not be read"))
+		' The two values the file held are back, and so is the name.
+		Assert.Equal(Saved.Split(" "c).Take(2), AfterShort.Split(" "c).Take(2))
+		Assert.EndsWith(" Mine", AfterShort)
 		Assert.Equal("Mine", Driver.Read(Function() Design_Name(Airfoil)))
 	End Sub
 End Class

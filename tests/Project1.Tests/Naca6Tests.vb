@@ -39,5 +39,14 @@ Public Class Naca6Tests
 		Create("NACA67", 0)
 		Assert.StartsWith("NACA 67-", Header(Airfoil))
 		Assert.InRange(Enumerable.Range(1, 99).Max(Function(I) HalfThickness(I / 100)), 0.074, 0.076)
+
+		' Cancel leaves the section, its name and its file name as they were.
+		Dim Before = Header(Airfoil) & "|" & Data_File(Airfoil)
+		Driver.OnForm("frmNACAGenerate6", Sub(F)
+			CType(F, frmNACAGenerate6).NACA63.PerformClick()
+			CType(F, frmNACAGenerate6).Cancel.PerformClick()
+		End Sub)
+		Driver.Run(Sub() Driver.MainForm.mnuNACAGenerate6.PerformClick())
+		Assert.Equal(Before, Header(Airfoil) & "|" & Data_File(Airfoil))
 	End Sub
 End Class
