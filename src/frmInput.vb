@@ -641,6 +641,8 @@ DeleteLine_Click_Error:
         Else
             Exit Sub
         End If
+        ' A value typed below the last point extends the section to that row.
+        If DataGridView1.CurrentRow.Index + 1 > Foil_Data_Count(Airfoil) Then Foil_Data_Count(Airfoil) = DataGridView1.CurrentRow.Index + 1
 
         If DataGridView1.CurrentCell.ColumnIndex = 0 Then
             If Not Answer = X_Data(DataGridView1.CurrentRow.Index + 1) Then

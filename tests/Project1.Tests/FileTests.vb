@@ -193,6 +193,31 @@ Public Class FileTests
 	End Sub
 
 	<Fact>
+	Public Sub PointsTypedIntoTheBlankGridAreStored()
+		StartTrial()
+		OpenPlain()
+		' Edit > Coordinate Data, Delete All, then every point typed into the blank grid.
+		Driver.OnForm("frmInput", Sub(I)
+			Dim G = CType(I, frmInput).DataGridView1
+			CType(I, frmInput).DeleteAll.PerformClick()
+			Dim Points = Enumerable.Reverse(Naca0012()).ToList()
+			For R = 0 To 60
+				For C = 0 To 1
+					G.CurrentCell = G(C, R)
+					G.BeginEdit(True)
+					G.EditingControl.Text = (If(C = 0, Points(R).X, Points(R).Y)).ToString("F6")
+					G.EndEdit()
+				Next
+			Next
+			CType(I, frmInput).Airfoil_Name.Text = "NACA 0012 typed"
+			CType(I, frmInput).UpdateCalcs.PerformClick()
+		End Sub)
+		Driver.Run(Sub() Driver.MainForm.mnuEditCoordinateData.PerformClick())
+		Assert.Equal("NACA 0012 typed", Header(Airfoil))
+		AssertIsNaca0012(0.000001)
+	End Sub
+
+	<Fact>
 	Public Sub CloseAsksAndResets()
 		StartTrial()
 		OpenPlain()
